@@ -62,7 +62,7 @@ Public Class clsWorks
     End Sub
 
     Public Sub RemoveWorkByIndex(ByVal Index As Integer)
-        If Works.Count > Index Then Works.Remove(Index)
+        If Works.Count >= Index Then Works.Remove(Index)
     End Sub
 
     Public Sub Clear()
