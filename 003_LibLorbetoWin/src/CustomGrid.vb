@@ -10,6 +10,10 @@ Public Class clsCell
     Public FG As Color
     Public BG As Color
     Public Alignment As modGridGlobals.CellAlignment
+    ''' <summary>
+    ''' On a header cell: the column's width when the grid's AutoColumnWidths is off; 0 for none.
+    ''' </summary>
+    Public FixedWidth As Integer
 End Class
 
 Public Class clsRow

@@ -13,6 +13,32 @@ Partial Friend Class CustomScrollbar
 
     End Sub
 
+    Public Event ValueChanged As EventHandler
+
+    Public Property Minimum As Integer
+    Public Property Maximum As Integer = 100
+    Public Property SmallChange As Integer = 1
+    Public Property LargeChange As Integer = 10
+    Public Property ChannelColor As Color
+    Public Property UpArrowImage As Image
+    Public Property DownArrowImage As Image
+    Public Property ThumbTopImage As Image
+    Public Property ThumbTopSpanImage As Image
+    Public Property ThumbMiddleImage As Image
+    Public Property ThumbBottomSpanImage As Image
+    Public Property ThumbBottomImage As Image
+
+    Private mvarValue As Integer
+    Public Property Value As Integer
+        Get
+            Value = mvarValue
+        End Get
+        Set(ByVal value As Integer)
+            mvarValue = value
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+        End Set
+    End Property
+
 End Class
 
 End Namespace

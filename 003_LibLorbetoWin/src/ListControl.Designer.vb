@@ -25,7 +25,7 @@ Partial Class ListControl
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ListControl))
         Me.PicDisplay = New System.Windows.Forms.PictureBox()
-        Me.CustomScrollbar1 = New LibLorbetoWin.CustomControls.CustomScrollbar()
+        Me.CustomScrollbar1 = New LibLorbetoWin.CustomScrollbar()
         CType(Me.PicDisplay, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -75,6 +75,6 @@ Partial Class ListControl
 
     End Sub
     Friend WithEvents PicDisplay As PictureBox
-    Friend WithEvents CustomScrollbar1 As CustomControls.CustomScrollbar
+    Friend WithEvents CustomScrollbar1 As CustomScrollbar
 End Class
 End Namespace

@@ -20,7 +20,7 @@ Public Class ListControl
 
     'Grid Parts
     Private UseHeaderRow As Boolean = False
-    Public Property AutoFitCols As Boolean = True
+    Public Property AutoColumnWidths As Boolean = True
     Dim mvarHeaderRow As clsRow = New clsRow
     Dim Transparent As Boolean
 
@@ -51,6 +51,21 @@ Public Class ListControl
         Get
             ColCount = Header.Cells.Count
         End Get
+    End Property
+
+    ''' <summary>
+    ''' The drawn width of column Col, without padding; 0 before the column has been measured.
+    ''' </summary>
+    Public Property ColWidth(ByVal Col As Integer) As Integer
+        Get
+            ColWidth = If(Col < Widths.Count, CInt(Widths(Col).Width), 0)
+        End Get
+        Set(ByVal value As Integer)
+            Do While Widths.Count <= Col
+                Widths.Add(New SizeF(0, MyFont.Height))
+            Loop
+            Widths(Col) = New SizeF(value, Widths(Col).Height)
+        End Set
     End Property
 
     Public Function Count() As Integer

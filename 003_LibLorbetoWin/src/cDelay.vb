@@ -54,10 +54,10 @@ Public Module cDelay
     Public Sub RegularDoEvents()
         ' To be called within loops to improve responsiveness, with low impact
         ' vs calling DoEvents on every loop
-        If Timer > c Then
+        If DateAndTime.Timer > c Then
             Application.DoEvents()
             ' Pumps at most once every 0.3 seconds of Timer.
-            c = Timer + 0.3
+            c = DateAndTime.Timer + 0.3
         End If
     End Sub
 

@@ -27,9 +27,9 @@ Public Class clsFormFont
                 If Force Or cSettings.sGet("OverrideFormFont", False) Then
                     If TypeOf C Is MenuStrip Then
                         C.Font = Font
-                    ElseIf TypeOf C Is SJList Then
+                    ElseIf TypeOf C Is ListControl Then
                         C.Font = Font
-                    ElseIf TypeOf C Is LibLorbetoControls.SJTabControl Then
+                    ElseIf TypeOf C Is clsTabControl Then
                         C.Font = Font
                     End If
                 End If

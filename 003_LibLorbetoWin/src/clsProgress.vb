@@ -135,11 +135,11 @@ Public Class clsProgress
     Private Sub ShowProgress(ByVal Pic1 As PictureBox, ByVal CurrentValue As Double, ByVal Maxvalue As Double, ByVal TextString As String, ByVal ShowPercent As Boolean, ByVal ForceShow As Boolean, ByVal TextColour As Color, ByVal BarColour As Color, ByVal BGColor As Color)
         Static i As Single
         If Not ForceShow Then
-            If Timer < i Then Exit Sub
+            If DateAndTime.Timer < i Then Exit Sub
         End If
 
         Try
-            i = Timer + 0.15
+            i = DateAndTime.Timer + 0.15
             ' When Maxvalue is zero, CurrentValue is taken as the fraction itself.
             If Maxvalue = 0 Then Maxvalue = 1
             Dim Value As Double = CurrentValue / Maxvalue

@@ -56,7 +56,7 @@ Public Class clsReportAsHtml
         If Not mvarTableWidth.Contains("%") Then
             ' Pixel widths are capped to the screen's working area less 10. Example: on a 1280 px
             ' area the cap is 1270.
-            If CInt(mvarTableWidth) > modMy.MyComputer.Screen.WorkingArea.Width - 10 Then mvarTableWidth = CInt(modMy.MyComputer.Screen.WorkingArea.Width - 10)
+            If CInt(mvarTableWidth) > My.Computer.Screen.WorkingArea.Width - 10 Then mvarTableWidth = CInt(My.Computer.Screen.WorkingArea.Width - 10)
         End If
         mvarTableBorder = 0
         mvarTableOpenCount = 0
@@ -79,7 +79,7 @@ Public Class clsReportAsHtml
     Public Sub Show()
         ' The ".html" suffix makes a different path from the temp file that was created, so the
         ' file opens by its extension.
-        Dim OutputFilename As String = modMy.MyComputer.FileSystem.GetTempFileName() + ".html"
+        Dim OutputFilename As String = My.Computer.FileSystem.GetTempFileName() + ".html"
         Show(OutputFilename)
     End Sub
     Public Sub Show(ByVal OutputFilename As String)

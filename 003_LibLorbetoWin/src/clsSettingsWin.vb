@@ -6,11 +6,11 @@ Namespace LibLorbetoWin
 ''' store and read calls for one window or list must use the same Prefix.
 ''' </summary>
 Public Class clsSettingsWin
-    Dim LocalSettings As LibLorbeto.clsSettings
+    Dim LocalSettings As LibLorbeto.SJSettings.clsSettings
     ''' <summary>
     ''' Only the reference is kept, so writes made here go to the caller's settings object.
     ''' </summary>
-    Sub New(ByRef SettingsClass As LibLorbeto.clsSettings)
+    Sub New(ByRef SettingsClass As LibLorbeto.SJSettings.clsSettings)
         LocalSettings = SettingsClass
     End Sub
     ''' <summary>
@@ -217,7 +217,7 @@ Public Class clsSettingsWin
     ''' </summary>
     ''' <param name="Prefix"></param>
     ''' <param name="List1"></param>
-    Public Sub StoreColumnSettings(ByVal Prefix As String, ByVal List1 As LibLorbetoControls.CustomControls.SJList)
+    Public Sub StoreColumnSettings(ByVal Prefix As String, ByVal List1 As ListControl)
         Try
             Dim i As Integer
             'Store column widths
@@ -241,7 +241,7 @@ Public Class clsSettingsWin
     ''' </summary>
     ''' <param name="Prefix"></param>
     ''' <param name="List1"></param>
-    Public Sub ReadColumnSettings(ByVal Prefix As String, ByVal List1 As LibLorbetoControls.CustomControls.SJList)
+    Public Sub ReadColumnSettings(ByVal Prefix As String, ByVal List1 As ListControl)
         Try
             Dim ColW As Integer
             'Read column widths

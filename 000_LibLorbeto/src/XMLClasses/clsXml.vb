@@ -20,10 +20,15 @@ Public Class clsXml
     End Function
 
     ''' <summary>
-    ''' Encodes like HtmlEncode, for text written into a page.
+    ''' Encodes like HtmlEncode and writes every character beyond ASCII as a numeric entity, so a
+    ''' page stays right whatever encoding it is saved in.
     ''' </summary>
     Public Function TextToHtmlConst(ByVal Text As String) As String
-        TextToHtmlConst = HtmlEncode(Text)
+        Dim sb As New Text.StringBuilder
+        For Each c As Char In HtmlEncode(Text)
+            If AscW(c) > 127 Then sb.Append("&#" & AscW(c) & ";") Else sb.Append(c)
+        Next
+        TextToHtmlConst = sb.ToString
     End Function
 
     ''' <summary>

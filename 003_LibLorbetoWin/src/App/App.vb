@@ -25,7 +25,7 @@ Public Module App
 	End Property
 
 	Public Function Version() As String
-		Version = modMy.MyApplication.Info.Version.ToString()
+		Version = My.Application.Info.Version.ToString()
 	End Function
 
 	Public ReadOnly Property Title As String

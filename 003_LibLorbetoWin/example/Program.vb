@@ -1,0 +1,107 @@
+''' <summary>
+''' Runs one job of LibLorbetoWin the way a program calls it: WinExample JOB [INPUT...]. Settings
+''' are kept in settings.ini, beside the program when one stands there, else in its local
+''' application data folder; the log goes beside them. Results are printed.
+''' </summary>
+Public Module Program
+    Public Function Main(ByVal Args() As String) As Integer
+        SETTINGS_FILE = cSettings.AutoSettingsFile
+        DATAPATH = cFile.PathOnly(SETTINGS_FILE)
+        cFile.MkMissingDir(DATAPATH)
+        cLog.OverrideLogFilename(IO.Path.Combine(DATAPATH, "log.txt"))
+        cSettings.LoadSettings(SETTINGS_FILE)
+        Dim Job As String = If(Args.Length > 0, Args(0), "")
+        Dim Input() As String = Args.Skip(1).ToArray
+
+        Select Case Job
+            Case "about"
+                ' [hide-donate | register URL PROGNAME]
+                Dim F As New frmAbout
+                If Input.Length > 0 AndAlso Input(0) = "hide-donate" Then F.HideDonate()
+                If Input.Length > 2 AndAlso Input(0) = "register" Then F.ChangeDonateToRegister(Input(1), Input(2))
+                F.ShowDialog()
+            Case "splash"
+                ' TITLE ABOUT STATUS...: each status shows for a second, then the splash hides
+                Dim F As New frmSplash(Input(0), Input(1))
+                F.Show()
+                For Each Status As String In Input.Skip(2)
+                    F.UpdateSplash(Status)
+                    cDelay.Delay(1)
+                Next
+                F.DoHide()
+            Case "password"
+                ' [confirm]
+                Dim F As New frmPassword(True, "Enter the password", Input.Contains("confirm"))
+                F.ShowDialog()
+                Console.WriteLine("Cancelled=" & F.Cancelled & " Remember=" & F.Remember & " Password=" & F.Password)
+            Case "fontsize"
+                Dim F As New frmSetFontSize
+                F.ShowDialog()
+                Console.WriteLine("UIFont=" & cUIFont.UIFont.Size & " OverrideFormFont=" & cSettings.sGet("OverrideFormFont", False))
+            Case "substitutions"
+                ' FILE: the pairs are read from it, edited, and written back
+                Dim Xml As String = ""
+                cFile.ReadTextAuto(Input(0), Xml, True)
+                Dim F As New frmSubstitutions(Xml)
+                If F.ShowDialog = DialogResult.OK Then cFile.WriteTextFile(Input(0), F.DataAsXML, True)
+                Console.Write(F.DataAsXML)
+            Case "textviewer"
+                ' TEXT [MORE...]: the first replaces the text, the others are appended
+                Dim F As New frmTextViewer
+                F.DataToForm(Input(0))
+                For Each More As String In Input.Skip(1)
+                    F.AppendToForm(More)
+                Next
+                F.ShowDialog()
+            Case "error"
+                ' MESSAGE [HELPPAGE]
+                Dim cErr As New clsShowError
+                cErr.ShowErr(Input(0), Reflection.MethodBase.GetCurrentMethod, If(Input.Length > 1, Input(1), ""))
+            Case "help"
+                ' [PAGE]: a page of the help folder beside the program
+                Dim cHelp As New clsHelp
+                If Input.Length > 0 Then cHelp.ShowHelp(Input(0)) Else cHelp.ShowHelp()
+            Case "report"
+                ' TITLE CELL...: a one-row table report, written to a file and opened
+                Dim R As New clsReportAsHtml(Input(0))
+                R.AddTitle()
+                R.OpenTable()
+                R.OpenRow()
+                For Each Cell As String In Input.Skip(1)
+                    R.AddCell(Cell)
+                Next
+                R.CloseRow()
+                R.CloseTable()
+                R.AddFooter("WinExample")
+                R.Show()
+            Case "download"
+                ' URL FILE
+                Dim Net As New clsInternet
+                Console.WriteLine("Downloaded=" & Net.DownloadFile(cSettings, Input(0), Input(1), False))
+            Case "fetch"
+                ' URL
+                Dim Net As New clsInternet
+                Console.Write(Net.DownloadToString(cSettings, Input(0)))
+            Case "window"
+                ' A window with a list whose size, place and columns are kept between runs
+                Dim F As New Form With {.Text = "Kept window"}
+                Dim L As New ListView With {.View = View.Details, .Dock = DockStyle.Fill}
+                L.Columns.Add("Name", 120)
+                L.Columns.Add("Value", 80)
+                F.Controls.Add(L)
+                cSettingsW.ReadWindowSettings("Example", F, False)
+                cSettingsW.ReadColumnSettings("Example", L)
+                F.ShowDialog()
+                cSettingsW.StoreWindowSettings("Example", F)
+                cSettingsW.StoreColumnSettings("Example", L)
+                Console.WriteLine("Size=" & F.Width & "x" & F.Height & " Columns=" & L.Columns(0).Width & "," & L.Columns(1).Width)
+            Case Else
+                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, substitutions, textviewer, error, help, report, download, fetch, window")
+                Return 2
+        End Select
+
+        cSettings.SaveSettings(SETTINGS_FILE)
+        cLog.WriteActionsToLog()
+        Return 0
+    End Function
+End Module

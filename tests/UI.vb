@@ -1,0 +1,76 @@
+Imports Xunit
+
+' Forms share one display, so the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Drives windows the way a user does, on the test's own thread: acts once a form is shown, and
+''' answers the message boxes that come up meanwhile.
+''' </summary>
+Public Module UI
+    ''' <summary>
+    ''' Runs Act on F's thread as soon as F is shown (for ShowDialog, inside its modal loop).
+    ''' </summary>
+    Public Sub WhenShown(ByVal F As Form, ByVal Act As Action)
+        AddHandler F.Shown, Sub() F.BeginInvoke(Act)
+    End Sub
+
+    ''' <summary>
+    ''' While Act runs, every message box is answered with the button whose text (without "&amp;")
+    ''' is Answer, and the boxes' texts are returned in the order they came.
+    ''' </summary>
+    Public Function AnswerMessageBoxes(ByVal Answer As String, ByVal Act As Action) As List(Of String)
+        Dim Seen As New List(Of String)
+        Using T As New Timer With {.Interval = 100}
+            AddHandler T.Tick, Sub()
+                                   For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                                       If F.GetType.Name.Contains("MessageBox") AndAlso F.Visible Then
+                                           Seen.Add(AllText(F))
+                                           Dim B As Button = AllControls(F).OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = Answer)
+                                           If B IsNot Nothing Then B.PerformClick() Else F.Close()
+                                       End If
+                                   Next
+                               End Sub
+            T.Start()
+            Act()
+        End Using
+        Return Seen
+    End Function
+
+    ''' <summary>
+    ''' Pumps the message queue for Seconds, so timers tick and windows paint.
+    ''' </summary>
+    Public Sub Pump(ByVal Seconds As Double)
+        Dim Until As Date = Now.AddSeconds(Seconds)
+        Do While Now < Until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Public Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>
+    ''' Mono's message box draws its text itself and keeps it in a private field.
+    ''' </summary>
+    Private Function AllText(ByVal F As Form) As String
+        Dim Fields = F.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String))
+        Return F.Text & " " & String.Join(" ", Fields.Select(Function(x) CStr(x.GetValue(F))))
+    End Function
+
+    ''' <summary>
+    ''' What stubs/xdg-open was asked to open while Act ran.
+    ''' </summary>
+    Public Function Opened(ByVal Act As Action) As String()
+        Dim Log As String = IO.Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Log)
+        Act()
+        For i As Integer = 1 To 50
+            If New IO.FileInfo(Log).Length > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return IO.File.ReadAllLines(Log)
+    End Function
+End Module
