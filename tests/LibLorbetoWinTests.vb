@@ -8,7 +8,7 @@ Public Class LibLorbetoWinTests
     Public Sub PasswordIsReadBackAfterOK()
         Using F As New frmPassword(True, "Password", True)
             Dim Boxes As List(Of String) = Nothing
-            WhenShown(F, Sub()
+            RunDialog(F, Sub()
                              F.txtPW.Text = "secret" : F.txtConfirmPwd.Text = "other"
                              Boxes = AnswerMessageBoxes("OK", Sub()
                                                                    F.cmdOK.PerformClick()
@@ -18,7 +18,6 @@ Public Class LibLorbetoWinTests
                              F.txtConfirmPwd.Text = "secret" : F.chkRemember.Checked = True
                              F.cmdOK.PerformClick()
                          End Sub)
-            F.ShowDialog()
             Assert.Single(Boxes)
             Assert.Contains("do not match", Boxes(0))
             Assert.False(F.Cancelled)

@@ -9,11 +9,22 @@ Imports Xunit
 ''' </summary>
 Public Module UI
     ''' <summary>
-    ''' Runs Act on F's thread as soon as F is shown (for ShowDialog, inside its modal loop).
+    ''' Shows F as a dialog and runs Act inside its modal loop once it is shown. A failure in Act
+    ''' closes the dialog and is thrown from here.
     ''' </summary>
-    Public Sub WhenShown(ByVal F As Form, ByVal Act As Action)
-        AddHandler F.Shown, Sub() F.BeginInvoke(Act)
-    End Sub
+    Public Function RunDialog(ByVal F As Form, ByVal Act As Action) As DialogResult
+        Dim Failure As Exception = Nothing
+        AddHandler F.Shown, Sub() F.BeginInvoke(Sub()
+                                                     Try
+                                                         Act()
+                                                     Catch ex As Exception
+                                                         Failure = ex
+                                                         F.Close()
+                                                     End Try
+                                                 End Sub)
+        RunDialog = F.ShowDialog()
+        If Failure IsNot Nothing Then Throw New Exception("In the dialog: " & Failure.Message, Failure)
+    End Function
 
     ''' <summary>
     ''' While Act runs, every message box is answered with the button whose text (without "&amp;")
