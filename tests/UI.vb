@@ -72,16 +72,16 @@ Public Module UI
     End Function
 
     ''' <summary>
-    ''' What stubs/xdg-open was asked to open while Act ran.
+    ''' What stubs/xdg-open was asked to open while Act ran, once Count things were (or 5 s).
     ''' </summary>
-    Public Function Opened(ByVal Act As Action) As String()
+    Public Function Opened(ByVal Act As Action, Optional ByVal Count As Integer = 1) As String()
         Dim Log As String = IO.Path.GetTempFileName()
         Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Log)
         Act()
         For i As Integer = 1 To 50
-            If New IO.FileInfo(Log).Length > 0 Then Exit For
+            If IO.File.ReadAllLines(Log).Length >= Count Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Return IO.File.ReadAllLines(Log)
+        Return IO.File.ReadAllLines(Log).Select(Function(s) s.Trim(""""c)).ToArray
     End Function
 End Module

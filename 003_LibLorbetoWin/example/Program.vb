@@ -95,8 +95,70 @@ Public Module Program
                 cSettingsW.StoreWindowSettings("Example", F)
                 cSettingsW.StoreColumnSettings("Example", L)
                 Console.WriteLine("Size=" & F.Width & "x" & F.Height & " Columns=" & L.Columns(0).Width & "," & L.Columns(1).Width)
+            Case "formfont"
+                ' FONTNAME: a window whose font menu lists the fonts, the current one ticked
+                Dim F As New Form With {.Text = "Form font"}
+                Dim Menu As New MenuStrip, mnuFont As New ToolStripMenuItem("Font")
+                Menu.Items.Add(mnuFont)
+                F.Controls.Add(Menu)
+                F.Controls.Add(New TextBox With {.Name = "txtSample", .Text = "Sample", .Top = 40})
+                Dim cFont As New clsFormFont
+                cFont.SetFormFont(F, New Font(Input(0), 11), True, True)
+                cFont.FillFontMenu(mnuFont)
+                cFont.TickCurrentFont(mnuFont)
+                F.ShowDialog()
+                Console.WriteLine("Font=" & F.Font.Name & " Ticked=" & String.Join(",", mnuFont.DropDownItems.Cast(Of ToolStripMenuItem).Where(Function(m) m.Checked).Select(Function(m) m.Text)))
+            Case "drawing"
+                ' DONE TOTAL TEXT...: a picture box with the text printed line by line and a progress bar
+                Dim F As New Form With {.Text = "Drawing", .Width = 420, .Height = 300}
+                Dim Pic As New PictureBox With {.Dock = DockStyle.Fill}, Bar As New PictureBox With {.Dock = DockStyle.Bottom, .Height = 24}
+                F.Controls.Add(Pic)
+                F.Controls.Add(Bar)
+                F.Show()
+                Dim cPic As New clsPicBox(Pic, Color.White)
+                For Each Line As String In Input.Skip(2)
+                    cPic.Print(Line)
+                Next
+                cPic.Line(10, 200, 200, 200, Color.Red)
+                Dim cProgress As New clsProgress
+                cProgress.ShowProgressPercentForced(Bar, CLng(Input(0)), CLng(Input(1)))
+                F.Hide()
+                F.ShowDialog()
+            Case "print"
+                ' TEXT: printed through a preview controller; prints the number of pages
+                Dim Doc As New Drawing.Printing.PrintDocument
+                Dim Preview As New Drawing.Printing.PreviewPrintController
+                Doc.PrintController = Preview
+                Dim cPrint As New clsPrint
+                cPrint.PrintText(Doc, Input(0))
+                Console.WriteLine("Pages=" & Preview.GetPreviewPageInfo.Length)
+            Case "menu"
+                ' A menu whose items are switched off, then on again
+                Dim mnuFile As New ToolStripMenuItem("File")
+                mnuFile.DropDownItems.Add("Open")
+                mnuFile.DropDownItems.Add(New ToolStripSeparator)
+                mnuFile.DropDownItems.Add("Quit")
+                Dim cMenu As New clsMenuSubs
+                cMenu.DisableDropdownItems(mnuFile)
+                Console.WriteLine("Disabled: Open=" & mnuFile.DropDownItems(0).Enabled & " Quit=" & mnuFile.DropDownItems(2).Enabled)
+                cMenu.EnableDropdownItems(mnuFile)
+                Console.WriteLine("Enabled: Open=" & mnuFile.DropDownItems(0).Enabled & " Quit=" & mnuFile.DropDownItems(2).Enabled)
+            Case "instance"
+                Dim cInstance As New clsInstance
+                Console.WriteLine("AlreadyRunning=" & cInstance.IsAlreadyRunning)
+            Case "highlight"
+                ' TEXT
+                Dim T As New TextBox With {.Text = Input(0)}
+                Dim cText As New clsText
+                cText.HighlightText(T)
+                Console.WriteLine("Selected=" & T.SelectedText)
+            Case "delay"
+                ' SECONDS
+                Dim Started As Date = Now
+                cDelay.Delay(CSng(Input(0)))
+                Console.WriteLine("Waited=" & Math.Round((Now - Started).TotalSeconds, 1))
             Case Else
-                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, substitutions, textviewer, error, help, report, download, fetch, window")
+                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, formfont, substitutions, textviewer, error, help, report, drawing, print, menu, instance, highlight, delay, download, fetch, window")
                 Return 2
         End Select
 

@@ -315,7 +315,7 @@ AddIt:  SB.AppendLine(TextString)
 
     Public Sub AddCentered(ByVal TextString As String)
         TextString = cHtml.ReplaceCRLFWithBR(TextString)
-        SB.AppendLine(Center(TextString))
+        SB.AppendLine("<center>" & TextString & "</center>")
     End Sub
 
     Public Sub OverrideTitle(ByVal NewTitle As String)
@@ -323,7 +323,7 @@ AddIt:  SB.AppendLine(TextString)
     End Sub
 
     Public Sub AddTitle()
-        SB.AppendLine(Center(H1(cHtml.TextToHtmlConst(Title))))
+        SB.AppendLine("<center>" & H1(Title) & "</center>")
     End Sub
 
     Public Sub AddFooter(ByVal AppName As String)

@@ -63,7 +63,6 @@ Public Class clsReportAsHtml
         mvarRowOpenCount = 0
         mvarCellOpenCount = 0
         mvarParaOpenCount = 0
-        SB = New StringBuilder
     End Sub
     Public Function ReportContent() As String
         'if you change this function, then also check AddTypePage and ViewReport
@@ -279,13 +278,13 @@ Public Class clsReportAsHtml
     Public Sub AddCentered(ByVal TextString As String)
         'marks the entire document as centered
         TextString = cHtml.ReplaceCRLFWithBR(TextString)
-        SB.AppendLine(Center(TextString))
+        SB.AppendLine("<center>" & TextString & "</center>")
     End Sub
     Public Sub OverrideTitle(ByVal NewTitle As String)
         Title = NewTitle
     End Sub
     Public Sub AddTitle()
-        SB.AppendLine(Center(H1(cHtml.TextToHtmlConst(Title))))
+        SB.AppendLine("<center>" & H1(Title) & "</center>")
     End Sub
     Public Sub AddFooter(AppName As String)
         AddBR(2)

@@ -10,14 +10,41 @@ Namespace LibLorbetoWin
 ''' </summary>
 Public Class frmSubstitutions
 
+    ''' <summary>
+    ''' The pairs in list order, each a &lt;PAIR&gt; within &lt;SUBSTITUTIONS&gt;.
+    ''' </summary>
     Public Function DataAsXML() As String
-
-        Return ""
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("<SUBSTITUTIONS>")
+        For Each p As clsWordPair In colSubstitutes
+            sb.AppendLine(vbTab & "<PAIR>" & cXML.EncloseString(p.OriginalWord, "<LookFor>", "</LookFor>") & cXML.EncloseString(p.NewWord, "<ReplaceWith>", "</ReplaceWith>") & cXML.EncloseBool(p.Enabled, "<Enabled>", "</Enabled>") & "</PAIR>")
+        Next
+        sb.AppendLine("</SUBSTITUTIONS>")
+        Return sb.ToString
     End Function
 
+    ''' <summary>
+    ''' Replaces the pairs with those of DataAsXML's text; text without pairs leaves none.
+    ''' </summary>
     Public Function CreateFromXML(strXML As String) As Boolean
-
-        Return True
+        Dim Items() As String = Nothing
+        Try
+            colSubstitutes.Clear()
+            cXML.ExtractXMLArray(strXML, "<SUBSTITUTIONS>", "</SUBSTITUTIONS>", "</PAIR>", Items)
+            For Each Item As String In Items
+                If Item.Contains("<PAIR>") Then
+                    Dim p As New clsWordPair
+                    p.OriginalWord = cXML.ExtractString(Item, "<LookFor>", "</LookFor>")
+                    p.NewWord = cXML.ExtractString(Item, "<ReplaceWith>", "</ReplaceWith>")
+                    p.Enabled = cXML.ExtractBoolean(Item, "<Enabled>", "</Enabled>")
+                    colSubstitutes.Add(p)
+                End If
+            Next
+            Return True
+        Catch ex As Exception
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
+            Return False
+        End Try
     End Function
 
     'Private Collection for class
@@ -121,11 +148,26 @@ Public Class frmSubstitutions
     End Sub
 
     Private Sub cmdPromote_Click(sender As Object, e As EventArgs) Handles cmdPromote.Click
-
+        MoveSelected(-1)
     End Sub
 
     Private Sub cmdDemote_Click(sender As Object, e As EventArgs) Handles cmdDemote.Click
+        MoveSelected(1)
+    End Sub
 
+    ''' <summary>
+    ''' Moves the first selected pair Offset places (-1 up, 1 down) and keeps it selected. The
+    ''' first pair goes no higher and the last no lower.
+    ''' </summary>
+    Private Sub MoveSelected(Offset As Integer)
+        If ListSubs.SelectedItems.Count = 0 Then Return
+        Dim j As Integer = ListSubs.SelectedItems(0).Index + 1
+        If j + Offset < 1 Or j + Offset > colSubstitutes.Count Then Return
+        Dim p As clsWordPair = colSubstitutes(j)
+        colSubstitutes.Remove(j)
+        colSubstitutes.Add(p, Nothing, j + Offset)
+        FillList()
+        ListSubs.Items(j + Offset - 1).Selected = True
     End Sub
 
     Private Sub ListView1_DoubleClick(sender As Object, e As EventArgs) Handles ListSubs.DoubleClick
@@ -142,18 +184,34 @@ Public Class frmSubstitutions
             .txtLookfor.Text = Selected.Text
             .txtReplaceWith.Text = Selected.SubItems(1).Text
 
-            .ShowDialog()
             'If it's canceled nothing changes. The user must cancel anyway to abort.
+            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                colSubstitutes(Selected.Index + 1).OriginalWord = .txtLookfor.Text
+                colSubstitutes(Selected.Index + 1).NewWord = .txtReplaceWith.Text
+                FillList()
+            End If
         End With
 
     End Sub
 
     Private Sub cmdExport_Click(sender As Object, e As EventArgs) Handles cmdExport.Click
-
+        Dim S As String = cFileSel.GetOutputFilename("Export substitutions", DATAPATH, "Substitutions.xml", "*.xml", "Substitutions|*.xml", True)
+        ' An empty name means the user cancelled.
+        If S.Length > 0 Then cFile.WriteTextFile(S, DataAsXML, True)
     End Sub
 
+    ''' <summary>
+    ''' The pairs of the chosen file replace those in the list.
+    ''' </summary>
     Private Sub cmdImport_Click(sender As Object, e As EventArgs) Handles cmdImport.Click
-
+        Using D As New OpenFileDialog With {.Title = "Import substitutions", .InitialDirectory = DATAPATH, .Filter = "Substitutions|*.xml"}
+            If D.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Dim strXML As String = ""
+                cFile.ReadTextAuto(D.FileName, strXML, True)
+                CreateFromXML(strXML)
+                FillList()
+            End If
+        End Using
     End Sub
 
 
@@ -164,11 +222,15 @@ Public Class frmSubstitutions
     End Sub
 
     Private Sub cmdHelp_Click(sender As Object, e As EventArgs) Handles cmdHelp.Click
-
+        Dim cHelp As New clsHelp
+        cHelp.ShowHelp("substitutions.htm")
     End Sub
 
+    ''' <summary>
+    ''' Rows stand in collection order, so row e.Index is pair e.Index + 1.
+    ''' </summary>
     Private Sub ListSubs_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles ListSubs.ItemCheck
-
+        colSubstitutes(e.Index + 1).Enabled = (e.NewValue = CheckState.Checked)
     End Sub
 
 
