@@ -95,7 +95,7 @@ Public Class ListControl
         CustomScrollbar1.Maximum = 100
         CustomScrollbar1.LargeChange = 10
         CustomScrollbar1.SmallChange = 1
-        CustomScrollbar1.Value = 1
+        CustomScrollbar1.Value = 0
     End Sub
 
     ''' <summary>
@@ -150,6 +150,12 @@ Public Class ListControl
             Next ' col
 
         Next ' cols
+        ' With AutoColumnWidths off, a header cell's FixedWidth, when set, is its column's width.
+        If Not AutoColumnWidths Then
+            For col = 1 To Header.Cells.Count
+                If Header.Cells(col).FixedWidth > 0 Then ColWidth(col - 1) = Header.Cells(col).FixedWidth
+            Next
+        End If
         G.Dispose()
     End Sub
 
@@ -240,9 +246,9 @@ Public Class ListControl
             PicDisplay.Refresh()
 
             If Not BorderLess Then
-            If B.Height > PicDisplay.BackgroundImage.Height And Not CustomScrollbar1.Visible Then
+            If HeaderHeight() + B.Height > VisibleHeight And Not CustomScrollbar1.Visible Then
                 CustomScrollbar1.Visible = True
-            ElseIf B.Height <= PicDisplay.BackgroundImage.Height And CustomScrollbar1.Visible Then
+            ElseIf HeaderHeight() + B.Height <= VisibleHeight And CustomScrollbar1.Visible Then
                 ' Reset to the top so the list starts unscrolled if the scrollbar is shown again.
                 CustomScrollbar1.Value = CustomScrollbar1.Minimum
                 CustomScrollbar1.Visible = False
@@ -387,9 +393,10 @@ Public Class ListControl
             G.FillRectangle(New SolidBrush(Row.BG), 0, rowStart, B.Width, MyFont.Height + 2)
             Dim colnum As Integer = 0
             For Each C As clsCell In Row.Cells
+                ' A missing cell is left blank but still takes its column's room.
+                colStart += WidthPadding / 2
                 If Not C Is Nothing Then
                     s = C.Text
-                    colStart += WidthPadding / 2
                     If colnum < Widths.Count Then
                         If C.FG.IsEmpty Then FGBrush = DefaultBrush Else FGBrush = New SolidBrush(C.FG)
                         ' The cell background is painted over the row background filled above.
@@ -397,8 +404,8 @@ Public Class ListControl
                         Dim xOffset = GetOffset(colnum, G.MeasureString(s, MyFont).Width, C.Alignment)
                         G.DrawString(s, MyFont, FGBrush, colStart + xOffset, rowStart)
                     End If
-                    colStart += (Widths(colnum).Width + (WidthPadding / 2))
                 End If
+                colStart += (Widths(colnum).Width + (WidthPadding / 2))
                 colnum += 1
             Next
         Catch ex As Exception
@@ -500,10 +507,11 @@ Public Class ListControl
             Dim cCol As Integer = -1
             Dim CurX As Integer = 0
             If e.Y <= HeaderHeight() Then
-                ' The hit test uses the measured widths without padding and counts from 1. With
-                ' widths 40 and 60, x 30 gives 1, x 90 gives 2, and beyond 100 nothing is sorted.
+                ' Columns count from 1, as the row cells do, and span their padding as drawn. With
+                ' widths 40 and 60 and padding 12, x 30 gives 1, x 90 gives 2, and beyond 124
+                ' nothing is sorted.
                 For Each W As SizeF In Widths
-                    CurX += W.Width
+                    CurX += W.Width + WidthPadding
                     cIter += 1
                     If e.X <= CurX Then
                         cCol = cIter
@@ -527,6 +535,7 @@ Public Class ListControl
                 End If
 
                 SetupSort(cCol, CurrentSort)
+                DrawGrid()
             End If
         End If
 

@@ -30,7 +30,7 @@ Public Class clsRowComparer : Implements IComparer(Of clsRow)
                     Else
                         Return -1
                     End If
-                ElseIf CellL.Text = CellR.Text Then
+                ElseIf Val(CellL.Text) = Val(CellR.Text) Then
                     Return 0
                 Else
                     If SortOrder = SortOrder.Descending Then

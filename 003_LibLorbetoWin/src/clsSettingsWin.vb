@@ -211,7 +211,7 @@ Public Class clsSettingsWin
         End Try
     End Sub
     ''' <summary>
-    ''' Stores width of each column in an SJlist. Assigns names to the variables
+    ''' Stores width of each column in a ListControl. Assigns names to the variables
     ''' based on the index of the column. Use Prefix to discriminate between apps.
     ''' Call this in the form unload event to save the settings.
     ''' </summary>
@@ -235,7 +235,7 @@ Public Class clsSettingsWin
         End Try
     End Sub
     ''' <summary>
-    ''' Reads stored width of each column in a listview. Use Prefix to discriminate between
+    ''' Reads stored width of each column in a ListControl. Use Prefix to discriminate between
     ''' apps. Assigns names to the variables based on the index of the column.
     ''' Call this in the form load event to read in the settings.
     ''' </summary>
@@ -245,7 +245,7 @@ Public Class clsSettingsWin
         Try
             Dim ColW As Integer
             'Read column widths
-            If cSettingsW.LocalSettings.isSettingPresent(Prefix & "0_W") Then
+            If LocalSettings.isSettingPresent(Prefix & "0_W") Then
                 List1.AutoColumnWidths = False
             End If
             For i As Integer = 0 To List1.ColCount - 1
@@ -257,7 +257,7 @@ Public Class clsSettingsWin
                     List1.ColWidth(i) = ColW
                 Else
                     List1.ColWidth(i) = ColW
-                    List1.Header.Cells(i).FixedWidth = ColW
+                    List1.Header.Cells(i + 1).FixedWidth = ColW
                 End If
             Next i
             ' The grid is redrawn once, after every width is set.
