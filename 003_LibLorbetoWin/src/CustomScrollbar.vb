@@ -62,7 +62,6 @@ Partial Friend Class CustomScrollbar
     ''' <summary>
     ''' When on, the width is that of the up arrow image, whatever width is asked for.
     ''' </summary>
-    <System.ComponentModel.Browsable(True)>
     Public Overrides Property AutoSize As Boolean
         Get
             AutoSize = mvarAutoSize
