@@ -23,15 +23,16 @@ Public Module modGlobals
 
     ''' <summary>
     ''' Gives a form the interface font and, with a Prefix, the size and place it had when it last
-    ''' closed under that Prefix.
+    ''' closed under that Prefix; with a Theme, the form takes the theme's colours.
     ''' </summary>
-    Public Sub StandardFormSetup(ByVal F As Form, Optional ByVal Prefix As String = "")
+    Public Sub StandardFormSetup(ByVal F As Form, Optional ByVal Prefix As String = "", Optional ByVal Theme As LibLorbetoControls.ITheme = Nothing)
         Dim cFont As New clsFormFont
         cFont.SetFormFont(F, cUIFont.UIFont)
         If Prefix <> "" Then
             cSettingsW.ReadWindowSettings(Prefix, F)
             AddHandler F.FormClosing, Sub() cSettingsW.StoreWindowSettings(Prefix, F)
         End If
+        If Theme IsNot Nothing Then Theme.SetTheme(F)
     End Sub
 End Module
 End Namespace

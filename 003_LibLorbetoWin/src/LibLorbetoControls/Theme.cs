@@ -2,7 +2,7 @@ using System;
 using System.Drawing;
 using System.Windows.Forms;
 
-namespace LibLorbetoWin
+namespace LibLorbetoControls
 {
     // Simple class to store the themes in
     public class ThemeItem
@@ -26,7 +26,7 @@ namespace LibLorbetoWin
         public bool IsFG;
         public Color Color;
         public Color DefaultColor;
-        public string Desc;
+        public string Desc { get; set; }
 
         public ThemeItem(
             int NextID,
@@ -60,5 +60,38 @@ namespace LibLorbetoWin
         Boolean CreateFromXML(string XML);
 
         void SetToDefault();
+
+        /// <summary>
+        /// The theme's items, keyed by their Name.
+        /// </summary>
+        LibLorbeto.clsCollection<ThemeItem> colColours { get; }
+
+        /// <summary>
+        /// The file name of the theme without folder and extension: "Dark" for Dark.SJTheme.
+        /// </summary>
+        string ThemeFileRoot { get; }
+
+        /// <summary>
+        /// The custom colours of the colour dialog, as the dialog keeps them.
+        /// </summary>
+        int[] CustomColours { get; set; }
+
+        Color Colour(ColourNamesBase.ColourNames Name);
+
+        void SaveTheme(string Filename);
+
+        void LoadTheme(string Filename);
+    }
+
+    /// <summary>
+    /// The names of the colours every theme has; a theme item's Name is one of these.
+    /// </summary>
+    public class ColourNamesBase
+    {
+        public enum ColourNames
+        {
+            ControlBG,
+            TextFG
+        }
     }
 }
