@@ -48,20 +48,20 @@ Public Class ThemeTests
     Public Sub EditorListsColoursByDescAndPreviewsEachOnTheOther()
         NewThemeFolder()
         Dim Theme As New ExampleTheme
-        Theme.colColours.ByKey("TextFG").Color = Color.Red
+        Theme.colColours.ByKey("ControlBG").Color = Color.Red
         Using F As New frmTheme(Theme)
             RunDialog(F, Sub()
-                             Assert.Equal({"Background", "Text"}, F.ListBox1.Items.Cast(Of Object).Select(Function(x) F.ListBox1.GetItemText(x)))
-                             ' Background: its colour behind the theme's text colour.
-                             Assert.Equal("ControlBG", F.lblWhat.Text)
-                             Assert.Equal(Grey, F.lblSample.BackColor.ToArgb)
-                             Assert.Equal(Red, F.lblSample.ForeColor.ToArgb)
-                             Theme.colColours.ByKey("ControlBG").Color = Color.Blue
+                             Assert.Equal({"Text", "Window"}, F.ListBox1.Items.Cast(Of Object).Select(Function(x) F.ListBox1.GetItemText(x)))
                              ' Text: its colour on the theme's background.
-                             F.ListBox1.SelectedIndex = 1
                              Assert.Equal("TextFG", F.lblWhat.Text)
-                             Assert.Equal(Red, F.lblSample.ForeColor.ToArgb)
-                             Assert.Equal(Color.Blue.ToArgb, F.lblSample.BackColor.ToArgb)
+                             Assert.Equal(Black, F.lblSample.ForeColor.ToArgb)
+                             Assert.Equal(Red, F.lblSample.BackColor.ToArgb)
+                             Theme.colColours.ByKey("TextFG").Color = Color.Blue
+                             ' Window: its colour behind the theme's text colour.
+                             F.ListBox1.SelectedIndex = 1
+                             Assert.Equal("ControlBG", F.lblWhat.Text)
+                             Assert.Equal(Red, F.lblSample.BackColor.ToArgb)
+                             Assert.Equal(Color.Blue.ToArgb, F.lblSample.ForeColor.ToArgb)
                              F.Close()
                          End Sub)
         End Using
@@ -75,45 +75,46 @@ Public Class ThemeTests
         Using F As New frmTheme(Theme)
             AddHandler F.ApplyTheme, Sub(T) Applied += 1
             RunDialog(F, Sub()
-                             ' Cancel keeps the colour and the custom colours.
+                             ' Text is shown. Cancel keeps its colour and the custom colours.
                              AnswerCommonDialog(Sub(D, C) Click(D, "Cancel"), Sub() F.cmdSelectColour.PerformClick())
-                             Assert.Equal(Grey, Argb(Theme, "ControlBG"))
+                             Assert.Equal(Black, Argb(Theme, "TextFG"))
                              Assert.Empty(Theme.CustomColours)
                              AnswerCommonDialog(Sub(D, C)
                                                     CType(C, ColorDialog).Color = Color.Red
                                                     Click(D, "OK")
                                                 End Sub, Sub() F.cmdSelectColour.PerformClick())
-                             Assert.Equal(Red, Argb(Theme, "ControlBG"))
-                             Assert.Equal(Red, F.lblSample.BackColor.ToArgb)
+                             Assert.Equal(Red, Argb(Theme, "TextFG"))
+                             Assert.Equal(Red, F.lblSample.ForeColor.ToArgb)
                              Assert.Equal(16, Theme.CustomColours.Length)
 
                              F.cmdResetColour.PerformClick()
-                             Assert.Equal(Grey, Argb(Theme, "ControlBG"))
+                             Assert.Equal(Black, Argb(Theme, "TextFG"))
 
-                             ' Text's colour copied onto Background.
+                             ' Window's colour copied onto Text.
                              F.ListBox1.SelectedIndex = 1
                              Assert.False(F.PasteColourToolStripMenuItem.Enabled)
                              F.CopyToolStripMenuItem.PerformClick()
                              F.ListBox1.SelectedIndex = 0
                              F.PasteColourToolStripMenuItem.PerformClick()
-                             Assert.Equal(Black, Argb(Theme, "ControlBG"))
+                             Assert.Equal(Grey, Argb(Theme, "TextFG"))
 
                              ' No keeps the theme; Yes resets it, saves it to THEMEFILE and applies it.
                              AnswerMessageBoxes("No", Sub() F.cmdReset.PerformClick())
-                             Assert.Equal(Black, Argb(Theme, "ControlBG"))
+                             Assert.Equal(Grey, Argb(Theme, "TextFG"))
                              Assert.Equal(0, Applied)
+                             F.BackColor = Color.Blue
                              Dim Boxes As List(Of String) = AnswerMessageBoxes("Yes", Sub() F.cmdReset.PerformClick())
                              Assert.Contains("Reset theme to default?", Boxes(0))
-                             Assert.Equal(Grey, Argb(Theme, "ControlBG"))
+                             Assert.Equal(Black, Argb(Theme, "TextFG"))
                              Assert.Equal(Grey, F.BackColor.ToArgb)
                              Assert.Equal(1, Applied)
                              F.Close()
                          End Sub)
         End Using
         Dim Saved As New ExampleTheme
-        Saved.colColours.ByKey("ControlBG").Color = Color.Red
+        Saved.colColours.ByKey("TextFG").Color = Color.Red
         Saved.LoadTheme(THEMEFILE)
-        Assert.Equal(Grey, Argb(Saved, "ControlBG"))
+        Assert.Equal(Black, Argb(Saved, "TextFG"))
     End Sub
 
     <Fact>

@@ -48,7 +48,7 @@ Public Class ExampleTheme
     Public Property CustomColours As Integer() = {} Implements ITheme.CustomColours
 
     Public Sub New()
-        mvarColours.Add(New ThemeItem(1, "ControlBG", "Background", Color.FromArgb(&HFFF0F0F0), False), "ControlBG")
+        mvarColours.Add(New ThemeItem(1, "ControlBG", "Window", Color.FromArgb(&HFFF0F0F0), False), "ControlBG")
         mvarColours.Add(New ThemeItem(2, "TextFG", "Text", Color.FromArgb(&HFF000000), True), "TextFG")
     End Sub
 

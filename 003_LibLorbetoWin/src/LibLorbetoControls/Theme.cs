@@ -28,6 +28,11 @@ namespace LibLorbetoControls
         public Color DefaultColor;
         public string Desc { get; set; }
 
+        /// <summary>
+        /// Desc, by which a sorted list (Mono's sorts by ToString) orders the items.
+        /// </summary>
+        public override string ToString() { return Desc; }
+
         public ThemeItem(
             int NextID,
             string MyName,
