@@ -158,8 +158,9 @@ Public Module Program
                 cDelay.Delay(CSng(Input(0)))
                 Console.WriteLine("Waited=" & Math.Round((Now - Started).TotalSeconds, 1))
             Case "grid", "grid-frame", "grid-widths" : ExampleGrid.Run(Job, Input)
+            Case "theme", "themed-form" : ThemeJobs.Run(Job, Input)
             Case Else
-                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, formfont, substitutions, textviewer, error, help, report, drawing, print, menu, instance, highlight, delay, download, fetch, window, grid, grid-frame, grid-widths")
+                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, formfont, substitutions, textviewer, error, help, report, drawing, print, menu, instance, highlight, delay, download, fetch, window, grid, grid-frame, grid-widths, theme, themed-form")
                 Return 2
         End Select
 
