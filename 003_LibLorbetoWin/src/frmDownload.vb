@@ -190,7 +190,7 @@ Public Class frmDownload
                 Catch ex As Exception
                 End Try
 
-                strNowUploading = FileNames.Item(lngFileCt)
+                strNowUploading = IO.Path.Combine(DestFolder, FileNames.Item(lngFileCt))
 
                 lblFileXofY.Text = "File " & lngFileCt & " of " & FileNames.Count & resultPrefix
 

@@ -1,0 +1,177 @@
+Imports LibLorbeto
+Imports LibLorbetoWin
+Imports LibLorbetoWin.Globals
+Imports LibLorbetoWin.FTPUpload
+Imports Xunit
+
+''' <summary>
+''' A real FTP server for the tests: Debian's pyftpdlib on 127.0.0.1 and a free port, serving a
+''' temp folder that holds pub/a.txt, pub/big.bin and pub/sub/c.txt. Sites are kept in a temp
+''' DATAPATH meanwhile; the site "local" points at the server with the folder "pub".
+''' </summary>
+Public Class FtpServer
+    Implements IDisposable
+
+    Public ReadOnly Root As String = IO.Path.Combine(IO.Path.GetTempPath, "ftptest" & Guid.NewGuid.ToString("N"))
+    Public ReadOnly Port As Integer
+    Private ReadOnly Server As Process
+    Private ReadOnly OldDataPath As String = DATAPATH
+
+    Public Sub New()
+        IO.Directory.CreateDirectory(IO.Path.Combine(Root, "srv", "pub", "sub"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(Root, "data"))
+        IO.File.WriteAllText(IO.Path.Combine(Root, "srv", "pub", "a.txt"), "hello" & vbCrLf)
+        Dim Big(299999) As Byte
+        Call New Random(1).NextBytes(Big)
+        IO.File.WriteAllBytes(IO.Path.Combine(Root, "srv", "pub", "big.bin"), Big)
+        IO.File.WriteAllText(IO.Path.Combine(Root, "srv", "pub", "sub", "c.txt"), "deep")
+
+        Dim L As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        L.Start()
+        Port = CType(L.LocalEndpoint, Net.IPEndPoint).Port
+        L.Stop()
+        Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -u user -P pass -d ""{1}"" -w", Port, IO.Path.Combine(Root, "srv"))) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
+        Server.BeginErrorReadLine()
+        Server.BeginOutputReadLine()
+        For i As Integer = 1 To 100
+            Try
+                Using C As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                End Using
+                Exit For
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+
+        DATAPATH = IO.Path.Combine(Root, "data")
+        cSites = New clsSites
+        cSites.AddSite(New clsSite With {.Name = "local", .Address = "127.0.0.1", .Port = Port, .Login = "user", .Password = "pass", .DefaultDest = "pub"})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Kill()
+        Server.WaitForExit()
+        DATAPATH = OldDataPath
+        IO.Directory.Delete(Root, True)
+    End Sub
+End Class
+
+Public Class FtpTests
+    Implements IClassFixture(Of FtpServer)
+
+    Private ReadOnly S As FtpServer
+
+    Public Sub New(ByVal Server As FtpServer)
+        S = Server
+    End Sub
+
+    Private Function Served(ByVal Name As String) As Byte()
+        Return IO.File.ReadAllBytes(IO.Path.Combine(S.Root, "srv", "pub", Name))
+    End Function
+
+    ''' <summary>
+    ''' Runs DoDownload as the example does; Events gets each event's name and message in order.
+    ''' </summary>
+    Private Function Download(ByVal Site As String, ByVal Folder As String, ByVal Dest As String, ByVal Silent As Boolean, ByVal Events As List(Of String), ByVal ParamArray Names() As String) As Boolean
+        Dim C As New clsCollection(Of String)
+        For Each N As String In Names
+            C.Add(N)
+        Next
+        Using F As New frmDownload
+            AddHandler F.FTPProgress, Sub(m) Events.Add("Progress " & m)
+            AddHandler F.FTPErrorMsg, Sub(m) Events.Add("Error " & m)
+            AddHandler F.FTPFinished, Sub() Events.Add("Finished")
+            F.Show()
+            Return F.DoDownload(Site, Folder, C, Dest, False, Silent)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub NamedFilesArriveWholeInTheDestFolder()
+        Dim Dest As String = IO.Path.Combine(S.Root, "named")
+        Dim Events As New List(Of String)
+        Assert.True(Download("local", "", Dest, True, Events, "a.txt", "big.bin"))
+        Assert.Equal(Served("a.txt"), IO.File.ReadAllBytes(IO.Path.Combine(Dest, "a.txt")))
+        Assert.Equal(Served("big.bin"), IO.File.ReadAllBytes(IO.Path.Combine(Dest, "big.bin")))
+        Assert.Contains("Progress Downloading big.bin - 293kb", Events)
+        Assert.Equal("Finished", Events.Last)
+    End Sub
+
+    ''' <summary>
+    ''' "*" takes the relative source folder from the login folder, though DoDownload has already
+    ''' changed into it, and brings its subfolders too.
+    ''' </summary>
+    <Fact>
+    Public Sub StarFetchesTheWholeFolder()
+        Dim Dest As String = IO.Path.Combine(S.Root, "star")
+        Dim Events As New List(Of String)
+        Assert.True(Download("local", "pub", Dest, True, Events, "*"))
+        Assert.Equal(Served("big.bin"), IO.File.ReadAllBytes(IO.Path.Combine(Dest, "big.bin")))
+        Assert.Equal("deep", IO.File.ReadAllText(IO.Path.Combine(Dest, "sub", "c.txt")))
+        Assert.Equal("Finished", Events.Last)
+    End Sub
+
+    <Theory>
+    <InlineData("blank", "", "Error Site details incomplete - blank - download failed.")>
+    <InlineData("wrongpw", "", "Error Code: 530 Message: Authentication failed.")>
+    <InlineData("local", "nofolder", "Error Could not change directory to nofolder (Code: 550 Message: No such file or directory.)")>
+    <InlineData("local", "", "Error Code: 550 Message: No such file or directory.")>
+    Public Sub FailuresReturnFalseWithTheirMessage(ByVal Site As String, ByVal Folder As String, ByVal Message As String)
+        cSites.AddSite(New clsSite With {.Name = "blank", .Address = "127.0.0.1", .Port = S.Port, .Login = "", .Password = "pass"})
+        cSites.AddSite(New clsSite With {.Name = "wrongpw", .Address = "127.0.0.1", .Port = S.Port, .Login = "user", .Password = "nope"})
+        Dim Events As New List(Of String)
+        Assert.False(Download(Site, Folder, IO.Path.Combine(S.Root, "fail"), True, Events, "missing.txt"))
+        Assert.Contains(Message, Events)
+    End Sub
+
+    <Fact>
+    Public Sub NotSilentARetriedLoginFailureIsBoxedTwice()
+        cSites.AddSite(New clsSite With {.Name = "wrongpw", .Address = "127.0.0.1", .Port = S.Port, .Login = "user", .Password = "nope"})
+        Dim Result As Boolean = True
+        Dim Boxes As List(Of String) = AnswerMessageBoxes("Retry", Sub() Result = Download("wrongpw", "", S.Root, False, New List(Of String), "a.txt"))
+        Assert.False(Result)
+        Assert.Equal(2, Boxes.Count)
+        Assert.Contains("Could not connect to 127.0.0.1 (Code: 530", Boxes(0))
+        Assert.Contains("Failed on second attempt to connect to 127.0.0.1", Boxes(1))
+    End Sub
+
+    ''' <summary>
+    ''' OK in the site form stores the edits, and they are read back by a new list, as after a
+    ''' restart; removing by name is kept as well.
+    ''' </summary>
+    <Fact>
+    Public Sub SiteFormStoresTheSiteForTheNextStart()
+        Using F As New frmSite
+            F.Fill(New clsSite With {.Name = "edited", .Address = "old.example"})
+            Assert.Equal(DialogResult.OK, RunDialog(F, Sub()
+                                                             F.txtAddress.Text = "127.0.0.1"
+                                                             F.nudPort.Value = 2121
+                                                             F.chkSSL.Checked = True
+                                                             F.cmdOK.PerformClick()
+                                                         End Sub))
+        End Using
+        Dim Site As clsSite = New clsSites().SiteByName("EDITED")
+        Assert.Equal("127.0.0.1", Site.Address)
+        Assert.Equal(2121, Site.Port)
+        Assert.True(Site.UseSSL)
+        cSites.RemoveSite("edited")
+        Assert.Equal("", New clsSites().SiteByName("edited").Address)
+    End Sub
+
+    ''' <summary>
+    ''' An upload into the relative default folder lands there, not in a folder of that name
+    ''' made inside it.
+    ''' </summary>
+    <Fact>
+    Public Sub UploadLandsInTheRelativeDefaultFolder()
+        Dim Local As String = IO.Path.Combine(S.Root, "up.txt")
+        IO.File.WriteAllText(Local, "up")
+        Dim Files As New clsCollection(Of String)
+        Files.Add(Local)
+        Using F As New frmUpload
+            F.Show()
+            Assert.True(F.DoUpload("local", "", Files, False, True))
+        End Using
+        Assert.Equal("up", IO.File.ReadAllText(IO.Path.Combine(S.Root, "srv", "pub", "up.txt")))
+    End Sub
+End Class
