@@ -159,8 +159,9 @@ Public Module Program
                 Console.WriteLine("Waited=" & Math.Round((Now - Started).TotalSeconds, 1))
             Case "grid", "grid-frame", "grid-widths" : ExampleGrid.Run(Job, Input)
             Case "theme", "themed-form" : ThemeJobs.Run(Job, Input)
+            Case "ftpsite", "ftpget" : ExampleFTP.Run(Job, Input)
             Case Else
-                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, formfont, substitutions, textviewer, error, help, report, drawing, print, menu, instance, highlight, delay, download, fetch, window, grid, grid-frame, grid-widths, theme, themed-form")
+                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, formfont, substitutions, textviewer, error, help, report, drawing, print, menu, instance, highlight, delay, download, fetch, window, grid, grid-frame, grid-widths, theme, themed-form, ftpsite, ftpget")
                 Return 2
         End Select
 
