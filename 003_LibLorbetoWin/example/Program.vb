@@ -95,8 +95,9 @@ Public Module Program
                 cSettingsW.StoreWindowSettings("Example", F)
                 cSettingsW.StoreColumnSettings("Example", L)
                 Console.WriteLine("Size=" & F.Width & "x" & F.Height & " Columns=" & L.Columns(0).Width & "," & L.Columns(1).Width)
+            Case "update" : ExampleUpdater.Run(Input) ' [beta] [quiet]
             Case Else
-                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, substitutions, textviewer, error, help, report, download, fetch, window")
+                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, substitutions, textviewer, error, help, report, download, fetch, window, update")
                 Return 2
         End Select
 

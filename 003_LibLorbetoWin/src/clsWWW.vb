@@ -1,6 +1,6 @@
 Namespace LibLorbetoWin
 ''' <summary>
-''' Pages of the maker's web sites, opened in the user's browser.
+''' Pages of the maker's web sites, opened in the user's browser, and the links of its update files.
 ''' </summary>
 Public Class clsWWW
     ''' <summary>
@@ -11,6 +11,25 @@ Public Class clsWWW
             SiteAddress = cSettings.sGet("LorbetoSite", "https://www.lorbeto.com/")
         End Get
     End Property
+
+    ''' <summary>
+    ''' The file on the maker's site that holds the newest version of ProgName, for example
+    ''' updates/yNotes/version.txt; the beta one is in updates/yNotes/beta/. Installers sit beside it.
+    ''' </summary>
+    Public Function GenVersionLink(ByVal ProgName As String, ByVal Beta As Boolean) As String
+        GenVersionLink = UpdateFolder(ProgName, Beta) & "version.txt"
+    End Function
+
+    ''' <summary>
+    ''' The text that describes the newest version, beside the version file.
+    ''' </summary>
+    Public Function GenDetailsLink(ByVal ProgName As String, ByVal Beta As Boolean) As String
+        GenDetailsLink = UpdateFolder(ProgName, Beta) & "details.txt"
+    End Function
+
+    Private Function UpdateFolder(ByVal ProgName As String, ByVal Beta As Boolean) As String
+        UpdateFolder = SiteAddress & "updates/" & ProgName & "/" & If(Beta, "beta/", "")
+    End Function
 
     Public Sub WebSiteVisit(ByVal URL As String)
         cFile.RunFile(URL)
