@@ -160,8 +160,9 @@ Public Module Program
             Case "grid", "grid-frame", "grid-widths" : ExampleGrid.Run(Job, Input)
             Case "theme", "themed-form" : ThemeJobs.Run(Job, Input)
             Case "ftpsite", "ftpget" : ExampleFTP.Run(Job, Input)
+            Case "update" : ExampleUpdater.Run(Input) ' [beta] [quiet]
             Case Else
-                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, formfont, substitutions, textviewer, error, help, report, drawing, print, menu, instance, highlight, delay, download, fetch, window, grid, grid-frame, grid-widths, theme, themed-form, ftpsite, ftpget")
+                Console.Error.WriteLine("Jobs: about, splash, password, fontsize, formfont, substitutions, textviewer, error, help, report, drawing, print, menu, instance, highlight, delay, download, fetch, window, grid, grid-frame, grid-widths, theme, themed-form, ftpsite, ftpget, update")
                 Return 2
         End Select
 
