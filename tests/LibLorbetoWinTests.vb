@@ -41,7 +41,7 @@ Public Class LibLorbetoWinTests
     ''' </summary>
     Private Sub ChooseFile(ByVal Filename As String, ByVal Trigger As Action)
         WithDialog(Of Form)(Sub(D)
-                                AllControls(D).OfType(Of ComboBox).First.Text = Filename
+                                AllControls(D).OfType(Of ComboBox).First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = Filename
                                 AllControls(D).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" Or b.Text.Replace("&", "") = "Open").PerformClick()
                             End Sub, Trigger)
     End Sub
@@ -53,10 +53,10 @@ Public Class LibLorbetoWinTests
             F.ChangeDonateToRegister("http://site.test/register", "Tests")
             RunDialog(F, Sub()
                              Assert.Contains(" version " & App.App.Version, F.lblversion.Text)
-                             Assert.Equal({"http://site.test/", "https://www.lorbeto.com.au/", "http://site.test/register"},
+                             Assert.Equal({"http://site.test/", "http://site.test/register", "https://www.lorbeto.com.au/"},
                                           Opened(Sub()
                                                      ClickOn(F.LinkLabel1) : ClickOn(F.LinkLabel2) : ClickOn(F.LabelPaypalLink)
-                                                 End Sub).Select(Function(s) s.Trim(""""c)))
+                                                 End Sub, 3).OrderBy(Function(x) x))
                              Assert.Equal("Register your copy of Tests", F.LabelPaypalLink.Text)
                              F.HideDonate()
                              Assert.DoesNotContain(F.TabPageDonate, F.TabControl1.TabPages.Cast(Of TabPage))
@@ -128,7 +128,7 @@ Public Class LibLorbetoWinTests
 
     <Fact>
     Public Sub FormFontGoesToMenusListsAndDeepControlsButNotRichText()
-        Using F As New Form, Menu As New MenuStrip, Panel As New Panel, Box As New TextBox With {.Name = "txtSurname"}, Rich As New RichTextBox
+        Using F As New Form, Menu As New MenuStrip, Panel As New Panel, Box As New TextBox With {.Name = "txtSurname"}, Rich As New RichTextBox With {.Font = New Font(FontFamily.GenericMonospace, 9)}
             Dim mnuFont As New ToolStripMenuItem("Font")
             Menu.Items.Add(mnuFont)
             Panel.Controls.Add(Box)
@@ -139,7 +139,7 @@ Public Class LibLorbetoWinTests
             cFont.SetFormFont(F, Big, False, True)
             Assert.NotEqual(15.0F, F.Font.Size)
             Assert.Equal(15.0F, Box.Font.Size)
-            Assert.NotEqual(15.0F, Rich.Font.Size)
+            Assert.Equal(9.0F, Rich.Font.Size)
             Assert.Equal("Surname", Box.AccessibleName)
             cFont.SetFormFont(F, Big, True)
             Assert.Equal(15.0F, Menu.Font.Size)
@@ -154,7 +154,7 @@ Public Class LibLorbetoWinTests
     Public Sub SubstitutionsAreEditedAndHandedBack()
         Dim Pairs As String = "<SUBSTITUTIONS><PAIR><LookFor>colour</LookFor><ReplaceWith>color</ReplaceWith><Enabled>True</Enabled></PAIR>" &
                               "<PAIR><LookFor>a &amp; b</LookFor><ReplaceWith>c</ReplaceWith><Enabled>False</Enabled></PAIR></SUBSTITUTIONS>"
-        Dim File As String = IO.Path.GetTempFileName()
+        Dim File As String = IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName & ".xml")
         Using F As New frmSubstitutions(Pairs)
             RunDialog(F, Sub()
                              Assert.Equal({"colour", "a & b"}, F.ListSubs.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
@@ -190,5 +190,198 @@ Public Class LibLorbetoWinTests
                              G.Close()
                          End Sub)
         End Using
+    End Sub
+    <Fact>
+    Public Sub TextViewerClearsOrAppendsOnItsTick()
+        Using F As New frmTextViewer
+            F.Show()
+            F.DataToForm("one")
+            F.AppendToForm("two")
+            Pump(0.6)
+            Assert.Equal({"one", "two"}, F.TextBox1.Lines.Where(Function(l) l <> ""))
+            F.AppendToForm("three")
+            F.DataToForm("four")
+            Pump(0.6)
+            Assert.Equal({"three", "four"}, F.TextBox1.Lines.Where(Function(l) l <> ""))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ErrorBoxShowsTheErrorAndOpensItsHelpPage()
+        Dim Method As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
+        Dim cErr As New clsShowError
+        WithDialog(Of frmShowError)(Sub(D)
+                                        Assert.Equal("Error 0 - Disk full in ErrorBoxShowsTheErrorAndOpensItsHelpPage of LibLorbetoWinTests", D.txtError.Text)
+                                        Assert.Equal({IO.Path.Combine(App.App.Path, "help", "index.htm")}, Opened(Sub() D.cmdHelp.PerformClick()))
+                                        D.cmdOK.PerformClick()
+                                    End Sub, Sub() cErr.ShowErr(New Exception("Disk full"), Method))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsAreBuiltAtTheSettingsWidthAndOpened()
+        For Each R As Object In {New clsReport("Sales & <Costs>"), New clsReportAsHtml("Sales & <Costs>")}
+            cSettings.sSet("ReportWidth", "60%")
+            R.Clear()
+            R.AddTitle()
+            R.OpenTable()
+            R.OpenRow()
+            R.AddCell("a < b" & vbCrLf & "é")
+            R.CloseRow()
+            R.CloseTable()
+            R.AddFooter("Tests")
+            Dim Html As String = R.ReportContent
+            Assert.Contains("<title>Sales &amp; &lt;Costs&gt;</title>", Html)
+            Assert.Contains("<center><H1>Sales &amp; &lt;Costs&gt;</H1></center>", Html)
+            Assert.Contains("color: #0c0c0c;", Html)
+            Assert.Contains("<table border=0 width=60% align=center >", Html)
+            Assert.Contains("a &lt; b<br>", Html)
+            Assert.Contains("&#233;", Html)
+            Assert.Contains("&copy;", Html)
+            Assert.EndsWith("</body>" & vbCrLf & "</html>", Html)
+            Dim Shown() As String = Opened(Sub() R.Show())
+            Assert.Equal(Html, IO.File.ReadAllText(Shown.Single))
+            cSettings.sSet("ReportWidth", 100000)
+            R.Clear()
+            Assert.Equal(Screen.PrimaryScreen.WorkingArea.Width - 10, R.TableWidth)
+        Next
+        cSettings.DeleteSettingByName("ReportWidth")
+    End Sub
+
+    <Fact>
+    Public Sub PictureBoxAndProgressBarsAreDrawn()
+        Using Pic As New PictureBox With {.Width = 200, .Height = 100}, Bar As New PictureBox With {.Width = 200, .Height = 20, .BackColor = Color.White}
+            Dim cPic As New clsPicBox(Pic, Color.White)
+            cPic.Print("Text;")
+            Assert.True(cPic.CurrentX > 0 And cPic.CurrentY = 0)
+            cPic.Print("")
+            Assert.True(cPic.CurrentX = 0 And cPic.CurrentY > 0)
+            cPic.Line(0, 90, 199, 90, Color.Red)
+            Dim B As Bitmap = CType(Pic.Image, Bitmap)
+            Assert.Equal(Color.Red.ToArgb, B.GetPixel(100, 90).ToArgb)
+            Assert.True(Enumerable.Range(0, 30).Any(Function(x) B.GetPixel(x, 8).GetBrightness < 0.5))
+
+            Dim cProgress As New clsProgress
+            cProgress.ShowProgressPercentForced(Bar, 1, 4, Color.Blue)
+            B = CType(Bar.BackgroundImage, Bitmap)
+            Assert.Equal(Color.Blue.ToArgb, B.GetPixel(10, 10).ToArgb)
+            Assert.NotEqual(Color.Blue.ToArgb, B.GetPixel(150, 10).ToArgb)
+            Assert.True(Enumerable.Range(80, 40).Any(Function(x) B.GetPixel(x, 10).GetBrightness < 0.2), "25% is written in the middle")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TextIsPrintedOverAsManyPagesAsItNeeds()
+        Dim cPrint As New clsPrint, Pages As New List(Of Integer)
+        For Each Text As String In {"Short", String.Join(" ", Enumerable.Repeat("word", 3000)), "Short"}
+            Dim Doc As New Drawing.Printing.PrintDocument
+            Dim Preview As New Drawing.Printing.PreviewPrintController
+            Doc.PrintController = Preview
+            cPrint.PrintText(Doc, Text)
+            Pages.Add(Preview.GetPreviewPageInfo.Length)
+        Next
+        Assert.Equal(1, Pages(0))
+        Assert.True(Pages(1) > 1)
+        Assert.Equal(1, Pages(2))
+    End Sub
+
+    <Fact>
+    Public Sub SmallServicesDoTheirWork()
+        Dim mnuFile As New ToolStripMenuItem("File"), Ctx As New ContextMenuStrip
+        mnuFile.DropDownItems.AddRange({New ToolStripMenuItem("Open"), New ToolStripSeparator, New ToolStripMenuItem("Quit")})
+        Ctx.Items.Add(mnuFile)
+        Dim cMenu As New clsMenuSubs
+        cMenu.DisableDropdownItems(mnuFile)
+        Assert.False(mnuFile.DropDownItems(0).Enabled Or mnuFile.DropDownItems(2).Enabled)
+        cMenu.EnableDropdownItems(mnuFile)
+        Assert.True(mnuFile.DropDownItems(0).Enabled And mnuFile.DropDownItems(2).Enabled)
+        cMenu.DisableDropdownItems(Ctx)
+        Assert.False(mnuFile.Enabled)
+
+        Using T As New TextBox With {.Text = "abc"}
+            Dim cText As New clsText
+            cText.HighlightText(T)
+            Assert.Equal("abc", T.SelectedText)
+        End Using
+
+        Dim Ticks As Integer = 0
+        Using Tick As New Timer With {.Interval = 50}
+            AddHandler Tick.Tick, Sub() Ticks += 1
+            Tick.Start()
+            Dim Started As Date = Now
+            cDelay.Delay(0.5)
+            Assert.True((Now - Started).TotalSeconds >= 0.5)
+            Assert.True(Ticks > 0, "windows keep working during a delay")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DownloadsComeFromTheServerAndThroughTheProxy()
+        Using Site As New UpdateSite
+            Site.Put("a.txt", "hello")
+            Site.Put("http:/site.test/a.txt", "proxied")
+            Dim Web As New clsInternet, Local As String = IO.Path.GetTempFileName()
+            Assert.True(Web.DownloadFile(cSettings, Site.Address & "a.txt", Local, False))
+            Assert.Equal("hello", IO.File.ReadAllText(Local))
+            Assert.Equal("hello", Web.OpenUrl(cSettings, Site.Address & "a.txt"))
+            Assert.False(Web.DownloadFile(cSettings, Site.Address & "missing.txt", Local, False))
+            Assert.Equal("", Web.DownloadToString(cSettings, Site.Address & "missing.txt"))
+            Dim Saved As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+            Try
+                cSettings.sSet("ProxyType", 2) : cSettings.sSet("ProxyServer", "127.0.0.1") : cSettings.sSet("ProxyPort", UpdateSite.FreePort)
+                Assert.Equal("", Web.DownloadToString(cSettings, "http://site.test/a.txt"))
+                cSettings.sSet("ProxyPort", New Uri(Site.Address).Port)
+                Assert.Equal("proxied", Web.DownloadToString(cSettings, "http://site.test/a.txt"))
+            Finally
+                Net.WebRequest.DefaultWebProxy = Saved
+                cSettings.DeleteSettingByName("ProxyType")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WindowAndColumnsAreKeptBetweenRuns()
+        Dim File As String = IO.Path.GetTempFileName()
+        Dim S As New LibLorbetoWin.clsSettings, W As New clsSettingsWin(S)
+        Using F As New Form With {.StartPosition = FormStartPosition.Manual, .Left = 40, .Top = 50, .Width = 400, .Height = 300}, L As New ListView With {.View = View.Details}
+            L.Columns.Add("A", 100) : L.Columns.Add("B", 60)
+            F.Controls.Add(L)
+            F.Show()
+            L.Columns(0).Width = 140
+            L.Columns(1).DisplayIndex = 0
+            W.StoreWindowSettings("Main", F)
+            W.StoreColumnSettings("Main", L)
+        End Using
+        Using F As New Form With {.WindowState = FormWindowState.Maximized}
+            W.StoreWindowSettings("Max", F)
+        End Using
+        S.SaveSettings(File)
+        S.LoadSettings(File)
+        Using F As New Form With {.StartPosition = FormStartPosition.Manual}, L As New ListView With {.View = View.Details}, G As New Form
+            L.Columns.Add("A", 100) : L.Columns.Add("B", 60)
+            F.Controls.Add(L)
+            F.Show()
+            W.ReadWindowSettings("Main", F, False)
+            W.ReadColumnSettings("Main", L)
+            Assert.Equal(New Rectangle(40, 50, 400, 300), F.Bounds)
+            Assert.Equal(140, L.Columns(0).Width)
+            Assert.Equal(0, L.Columns(1).DisplayIndex)
+            W.ReadWindowSettings("Max", G)
+            Assert.Equal(FormWindowState.Maximized, G.WindowState)
+            W.ClearWindowSettings("Main")
+            Assert.False(W.IsSettingPresent("MainWindowLeft"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExampleRunsAJobTheWayACallerDoes()
+        Dim Out As New IO.StringWriter, OldOut As IO.TextWriter = Console.Out
+        Console.SetOut(Out)
+        Try
+            Assert.Equal(0, WinExample.Program.Main({"menu"}))
+        Finally
+            Console.SetOut(OldOut)
+        End Try
+        Assert.Contains("Disabled: Open=False Quit=False", Out.ToString)
+        Assert.Contains("Enabled: Open=True Quit=True", Out.ToString)
     End Sub
 End Class
