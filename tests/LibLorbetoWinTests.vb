@@ -6,37 +6,6 @@ Imports Xunit
 Public Class LibLorbetoWinTests
 
     ''' <summary>
-    ''' A user's click on a control that has no PerformClick (a label, a link).
-    ''' </summary>
-    Private Sub ClickOn(ByVal C As Control)
-        If TypeOf C Is LinkLabel Then
-            Dim L As LinkLabel = DirectCast(C, LinkLabel)
-            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(L, {New LinkLabelLinkClickedEventArgs(L.Links(0))})
-        Else
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {EventArgs.Empty})
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' Runs Trigger, and Act on the first window of type T that it opens.
-    ''' </summary>
-    Private Sub WithDialog(Of T As Form)(ByVal Act As Action(Of T), ByVal Trigger As Action)
-        Dim Done As Boolean = False
-        Using Tick As New Timer With {.Interval = 100}
-            AddHandler Tick.Tick, Sub()
-                                      Dim D As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
-                                      If D IsNot Nothing And Not Done Then
-                                          Done = True
-                                          Act(D)
-                                      End If
-                                  End Sub
-            Tick.Start()
-            Trigger()
-        End Using
-        Assert.True(Done, GetType(T).Name & " did not open")
-    End Sub
-
-    ''' <summary>
     ''' Answers the file dialog that Trigger opens with Filename.
     ''' </summary>
     Private Sub ChooseFile(ByVal Filename As String, ByVal Trigger As Action)

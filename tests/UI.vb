@@ -84,4 +84,35 @@ Public Module UI
         Next
         Return IO.File.ReadAllLines(Log).Select(Function(s) s.Trim(""""c)).ToArray
     End Function
+
+    ''' <summary>
+    ''' A user's click on a control that has no PerformClick (a label, a link).
+    ''' </summary>
+    Public Sub ClickOn(ByVal C As Control)
+        If TypeOf C Is LinkLabel Then
+            Dim L As LinkLabel = DirectCast(C, LinkLabel)
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(L, {New LinkLabelLinkClickedEventArgs(L.Links(0))})
+        Else
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs Trigger, and Act on the first window of type T that it opens.
+    ''' </summary>
+    Public Sub WithDialog(Of T As Form)(ByVal Act As Action(Of T), ByVal Trigger As Action)
+        Dim Done As Boolean = False
+        Using Tick As New Timer With {.Interval = 100}
+            AddHandler Tick.Tick, Sub()
+                                      Dim D As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                      If D IsNot Nothing And Not Done Then
+                                          Done = True
+                                          Act(D)
+                                      End If
+                                  End Sub
+            Tick.Start()
+            Trigger()
+        End Using
+        Assert.True(Done, GetType(T).Name & " did not open")
+    End Sub
 End Module

@@ -62,7 +62,7 @@ Public Class frmLCD
         If e.KeyCode = Keys.Escape Then
             Hide()
             ' Lets the hide finish before ClosedForm handlers run.
-            LibLorbetoWin.Globals.modGlobals.cDelay.DoEvents()
+            LibLorbetoWin.cDelay.DoEvents()
             RaiseEvent ClosedForm()
         Else
             ' Right moves to the previous screen index, wrapping from 0 to the last screen.
