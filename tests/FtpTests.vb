@@ -26,22 +26,8 @@ Public Class FtpServer
         IO.File.WriteAllBytes(IO.Path.Combine(Root, "srv", "pub", "big.bin"), Big)
         IO.File.WriteAllText(IO.Path.Combine(Root, "srv", "pub", "sub", "c.txt"), "deep")
 
-        Dim L As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        L.Start()
-        Port = CType(L.LocalEndpoint, Net.IPEndPoint).Port
-        L.Stop()
-        Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -u user -P pass -d ""{1}"" -w", Port, IO.Path.Combine(Root, "srv"))) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
-        Server.BeginErrorReadLine()
-        Server.BeginOutputReadLine()
-        For i As Integer = 1 To 100
-            Try
-                Using C As New Net.Sockets.TcpClient("127.0.0.1", Port)
-                End Using
-                Exit For
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        Port = FreePort()
+        Server = StartServer(String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -u user -P pass -d ""{1}"" -w", Port, IO.Path.Combine(Root, "srv")), Port)
 
         DATAPATH = IO.Path.Combine(Root, "data")
         cSites = New clsSites

@@ -296,7 +296,7 @@ Public Class LibLorbetoWinTests
             Assert.Equal("", Web.DownloadToString(cSettings, Site.Address & "missing.txt"))
             Dim Saved As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
             Try
-                cSettings.sSet("ProxyType", 2) : cSettings.sSet("ProxyServer", "127.0.0.1") : cSettings.sSet("ProxyPort", UpdateSite.FreePort)
+                cSettings.sSet("ProxyType", 2) : cSettings.sSet("ProxyServer", "127.0.0.1") : cSettings.sSet("ProxyPort", FreePort())
                 Assert.Equal("", Web.DownloadToString(cSettings, "http://site.test/a.txt"))
                 cSettings.sSet("ProxyPort", New Uri(Site.Address).Port)
                 Assert.Equal("proxied", Web.DownloadToString(cSettings, "http://site.test/a.txt"))

@@ -115,4 +115,29 @@ Public Module UI
         End Using
         Assert.True(Done, GetType(T).Name & " did not open")
     End Sub
+
+    Public Function FreePort() As Integer
+        Dim L As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        L.Start()
+        FreePort = CType(L.LocalEndpoint, Net.IPEndPoint).Port
+        L.Stop()
+    End Function
+
+    ''' <summary>
+    ''' Starts a server (Debian's python3 with Args) and waits, 10 s at most, until Port listens.
+    ''' </summary>
+    Public Function StartServer(ByVal Args As String, ByVal Port As Integer) As Process
+        StartServer = Process.Start(New ProcessStartInfo("/usr/bin/python3", Args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        StartServer.BeginOutputReadLine()
+        StartServer.BeginErrorReadLine()
+        For i As Integer = 1 To 100
+            Try
+                Using C As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                End Using
+                Exit For
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+    End Function
 End Module

@@ -15,26 +15,8 @@ Public Class UpdateSite
     Public Sub New()
         Dim Port As Integer = FreePort()
         Address = "http://127.0.0.1:" & Port & "/"
-        Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m http.server " & Port & " --bind 127.0.0.1 -d " & Folder) With
-                               {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-        Server.BeginOutputReadLine() : Server.BeginErrorReadLine()
-        For i As Integer = 1 To 100
-            Try
-                Using C As New Net.Sockets.TcpClient("127.0.0.1", Port)
-                End Using
-                Exit For
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        Server = StartServer("-m http.server " & Port & " --bind 127.0.0.1 -d " & Folder, Port)
     End Sub
-
-    Public Shared Function FreePort() As Integer
-        Dim L As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        L.Start()
-        FreePort = CType(L.LocalEndpoint, Net.IPEndPoint).Port
-        L.Stop()
-    End Function
 
     Public Sub Put(ByVal File As String, ByVal Text As String)
         Dim Full As String = IO.Path.Combine(Folder, File)
@@ -129,7 +111,7 @@ Public Class UpdaterTests
 
     <Fact>
     Public Sub SiteDownIsAnErrorStatusAndNotACheck()
-        cSettings.sSet("LorbetoSite", "http://127.0.0.1:" & UpdateSite.FreePort & "/")
+        cSettings.sSet("LorbetoSite", "http://127.0.0.1:" & FreePort() & "/")
         Using U As New frmUpdater(False)
             Dim Events = Check(U, False, False, Sub()
                                                     Assert.Equal("The update site could not be reached.", U.lblStatus.Text)
