@@ -41,7 +41,7 @@ Public Class clsItem
         End Get
         Set(value As Integer)
             If mvarFullHeight < value Or value > 50 Then
-                mvarFullHeight = mvarHeight
+                mvarFullHeight = value
             End If
             mvarHeight = value
         End Set

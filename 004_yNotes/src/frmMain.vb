@@ -109,9 +109,9 @@ Public Class frmMain
 
 
         If cNotes.Count > 0 Then
-            ' We have at least one note, so don't show main window
-            Me.Show()
-            Me.Hide()
+            ' We have at least one note, so don't show main window. Load is followed by the
+            ' window being shown, so the hide is queued to run after that.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Hide))
         Else
             ' We need to show the main window otherwise there is nothing to get hold of
             Me.WindowState = FormWindowState.Normal
@@ -324,8 +324,8 @@ L0:
     End Sub
 
     Private Sub ShowNewNote(ByRef fNote As frmNote)
-        ' Every handler added here must be removed in CloseNoteForm, or hidden note forms stay
-        ' wired to this form.
+        ' Every handler added here must be removed in DeleteNote, or deleted note forms stay
+        ' wired to this form. Hidden notes stay wired, as they can be shown again.
         AddHandler fNote.SaveEvent, AddressOf SaveNote
         AddHandler fNote.CloseNote, AddressOf CloseNoteForm
         AddHandler fNote.NewNote, AddressOf NewNote
@@ -373,19 +373,21 @@ L0:
 
         SaveNote(cNote)
         fNote.Hide()
+    End Sub
+
+    Private Sub DeleteNote(ByRef cNote As clsItem, ByRef fNote As frmNote)
+        ' Closing saves the note before it is removed by ID, so the file is written twice.
+        CloseNoteForm(cNote, fNote)
         RemoveHandler fNote.SaveEvent, AddressOf SaveNote
         RemoveHandler fNote.CloseNote, AddressOf CloseNoteForm
         RemoveHandler fNote.NewNote, AddressOf NewNote
         RemoveHandler fNote.DeleteNote, AddressOf DeleteNote
-    End Sub
-
-    Private Sub DeleteNote(ByRef cNote As clsItem, ByRef fNote As frmNote)
-        ' Closing saves the note and detaches its handlers before it is removed by ID, so the file
-        ' is written twice.
-        CloseNoteForm(cNote, fNote)
         cNotes.RemoveByID(cNote.ID)
         cNotes.SaveDB(DATA_FILE)
         FillList()
+        ' Disposed once the menu click that may have led here is over, so Show all cannot bring
+        ' the window back.
+        BeginInvoke(New MethodInvoker(AddressOf fNote.Dispose))
     End Sub
 
     Private Sub NotifyIcon1_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick
@@ -484,8 +486,9 @@ L0:
         Dim iID As Integer
         If Item IsNot Nothing Then
             iID = Item.Name
-
-
+            For Each fNote As frmNote In My.Application.OpenForms.OfType(Of frmNote).ToList
+                If fNote.ID = iID Then DeleteNote(cNotes.ItemByID(iID), fNote)
+            Next
         End If
     End Sub
 

@@ -15,6 +15,8 @@ Public Module modGlobals
     Public cSpecialFolders As New clsSpecialFolders
     Public cFormSubs As New clsFormSubs
     Public cFileSel As New clsFileSel
+    Public cReg As New clsReg
+    Public cDecrypt As New clsDecrypt
 
     Public DATAPATH As String = ""
     Public SETTINGS_FILE As String = ""
