@@ -98,23 +98,21 @@ Public Module UI
     End Sub
 
     ''' <summary>
-    ''' Runs Trigger, and Act on the first window of type T that it opens.
+    ''' Runs Trigger, and Act on the first visible modal window of type T that it opens; that window.
     ''' </summary>
-    Public Sub WithDialog(Of T As Form)(ByVal Act As Action(Of T), ByVal Trigger As Action)
-        Dim Done As Boolean = False
+    Public Function WithDialog(Of T As Form)(ByVal Act As Action(Of T), ByVal Trigger As Action) As T
+        Dim Found As T = Nothing
         Using Tick As New Timer With {.Interval = 100}
             AddHandler Tick.Tick, Sub()
-                                      Dim D As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
-                                      If D IsNot Nothing And Not Done Then
-                                          Done = True
-                                          Act(D)
-                                      End If
-                                  End Sub
+                Found = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                If Found IsNot Nothing Then Tick.Stop() : Act(Found)
+            End Sub
             Tick.Start()
             Trigger()
         End Using
-        Assert.True(Done, GetType(T).Name & " did not open")
-    End Sub
+        Assert.True(Found IsNot Nothing, GetType(T).Name & " did not open")
+        Return Found
+    End Function
 
     Public Function FreePort() As Integer
         Dim L As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)

@@ -61,23 +61,6 @@ End Class
 
 Public Class YNotesTests
     ''' <summary>
-    ''' Runs Trigger, and Act on the first visible modal window of type T that it opens; that window.
-    ''' </summary>
-    Private Function WithDialog(Of T As Form)(ByVal Act As Action(Of T), ByVal Trigger As Action) As T
-        Dim Found As T = Nothing
-        Using Tick As New Timer With {.Interval = 100}
-            AddHandler Tick.Tick, Sub()
-                Found = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible And x.Modal)
-                If Found IsNot Nothing Then Tick.Stop() : Act(Found)
-            End Sub
-            Tick.Start()
-            Trigger()
-        End Using
-        Assert.True(Found IsNot Nothing, GetType(T).Name & " did not open")
-        Return Found
-    End Function
-
-    ''' <summary>
     ''' Answers the input box that Trigger opens: OK with Text, or Cancel when Text is Nothing.
     ''' </summary>
     Private Sub InputAnswer(ByVal Text As String, ByVal Trigger As Action)
