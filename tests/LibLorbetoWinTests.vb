@@ -5,16 +5,6 @@ Imports Xunit
 
 Public Class LibLorbetoWinTests
 
-    ''' <summary>
-    ''' Answers the file dialog that Trigger opens with Filename.
-    ''' </summary>
-    Private Sub ChooseFile(ByVal Filename As String, ByVal Trigger As Action)
-        WithDialog(Of Form)(Sub(D)
-                                AllControls(D).OfType(Of ComboBox).First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = Filename
-                                AllControls(D).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" Or b.Text.Replace("&", "") = "Open").PerformClick()
-                            End Sub, Trigger)
-    End Sub
-
     <Fact>
     Public Sub AboutBoxShowsVersionAndOpensItsLinks()
         cSettings.sSet("LorbetoSite", "http://site.test/")

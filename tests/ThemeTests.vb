@@ -144,10 +144,7 @@ Public Class ThemeTests
                              Assert.Equal("Dark", F.cmbThemes.Text)
                              Assert.Equal("Dark", Theme.ThemeFileRoot)
 
-                             AnswerCommonDialog(Sub(D, C)
-                                                    AllControls(D).OfType(Of ComboBox).First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = IO.Path.Combine(Folder, "Mine.SJTheme")
-                                                    Click(D, "Save")
-                                                End Sub, Sub() F.cmdSaveAs.PerformClick())
+                             ChooseFile(IO.Path.Combine(Folder, "Mine.SJTheme"), Sub() F.cmdSaveAs.PerformClick())
                              Assert.Equal(IO.Path.Combine(Folder, "Mine.SJTheme"), THEMEFILE)
                              Assert.Equal("Mine", F.cmbThemes.Text)
 

@@ -138,4 +138,24 @@ Public Module UI
             End Try
         Next
     End Function
+
+    ''' <summary>
+    ''' Answers the file dialog (Mono's DialogForm) that Trigger opens with Filename.
+    ''' </summary>
+    Public Sub ChooseFile(ByVal Filename As String, ByVal Trigger As Action)
+        Dim Done As Boolean = False
+        Using Tick As New Timer With {.Interval = 100}
+            AddHandler Tick.Tick, Sub()
+                Dim D As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.GetType.Name = "DialogForm")
+                If D Is Nothing Then Exit Sub
+                Tick.Stop()
+                Done = True
+                AllControls(D).OfType(Of ComboBox).First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = Filename
+                AllControls(D).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" Or b.Text.Replace("&", "") = "Open").PerformClick()
+            End Sub
+            Tick.Start()
+            Trigger()
+        End Using
+        Assert.True(Done, "the file dialog did not open")
+    End Sub
 End Module
