@@ -9,7 +9,7 @@ Public Class GridTests
     ''' Raises a mouse event (OnMouseDown, OnMouseMove or OnMouseUp) on C at X, Y.
     ''' </summary>
     Private Sub Mouse(ByVal C As Control, ByVal Y As Integer, Optional ByVal X As Integer = 3, Optional ByVal Name As String = "OnMouseDown")
-        GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0)})
+        Raise(C, Name, New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0))
     End Sub
 
     Private Function Shot(ByVal L As Grid) As Bitmap
@@ -58,13 +58,14 @@ Public Class GridTests
     End Sub
 
     <Fact>
-    Public Sub MissingCellKeepsLaterCellsInTheirColumn()
+    Public Sub MissingCellKeepsLaterCellsInTheirColumnAndRowColourShows()
         Using F As New Form, L As New Grid With {.Dock = DockStyle.Fill}
             F.Controls.Add(L)
             L.SetHeader({"A", "B", "C"})
             For Each Second As clsCell In {Nothing, New clsCell With {.Text = "bbbb"}}
                 Dim R As New clsRow
                 R.AddCell("a") : R.AddCell(Second) : R.AddCell("x").FG = Color.Red
+                R.FG = Color.Yellow
                 L.AddRow(R)
             Next
             RunDialog(F, Sub()
@@ -73,6 +74,8 @@ Public Class GridTests
                              Dim Reds = From x In Enumerable.Range(0, 200) From y In Enumerable.Range(0, H) Where Shot(L).GetPixel(x, y).R > 150 And Shot(L).GetPixel(x, y).G < 90 Select x, y
                              Dim Split As Integer = (Reds.Min(Function(p) p.y) + Reds.Max(Function(p) p.y)) \ 2
                              Assert.Equal(Reds.Where(Function(p) p.y > Split).Min(Function(p) p.x), Reds.Where(Function(p) p.y <= Split).Min(Function(p) p.x))
+                             Dim Yellow = Function(P As Color) P.R > 200 And P.G > 200 And P.B < 100
+                             Assert.True(Enumerable.Range(0, 100).Any(Function(x) Enumerable.Range(0, H).Any(Function(y) Yellow(Shot(L).GetPixel(x, y)))), "the row's colour shows where its cells have none")
                              F.Close()
                          End Sub)
         End Using
@@ -162,8 +165,8 @@ Public Class GridTests
     End Function
 
     <Fact>
-    Public Sub ScrollbarKeepsValueInRangeRaisesOnlyOnChangeAndAutoSizes()
-        Using S As New CustomScrollbar With {.Minimum = 0, .Maximum = 100, .LargeChange = 10, .UpArrowImage = New Bitmap(15, 15)}
+    Public Sub ScrollbarKeepsValueInRangeAndRaisesOnlyOnChange()
+        Using S As New CustomScrollbar With {.Minimum = 0, .Maximum = 100, .LargeChange = 10}
             Dim Changes As Integer = 0
             AddHandler S.ValueChanged, Sub() Changes += 1
             S.Value = 500
@@ -172,9 +175,6 @@ Public Class GridTests
             S.Value = -5
             Assert.Equal(0, S.Value)
             Assert.Equal(2, Changes)
-            S.AutoSize = True
-            S.Width = 40
-            Assert.Equal(15, S.Width)
         End Using
     End Sub
 

@@ -4,19 +4,13 @@ Imports Xunit
 
 Public Class LCDTesterTests
 
-    Private Shared Function Xdo(ParamArray Args() As String) As String
-        Dim P As Process = Process.Start(New ProcessStartInfo("xdotool", String.Join(" ", Args)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Xdo = P.StandardOutput.ReadToEnd.Trim
-        P.WaitForExit()
-    End Function
-
     ''' <summary>
     ''' Clicks at X, Y within the window named Title, as a user's mouse does.
     ''' </summary>
     Private Shared Sub ClickAt(ByVal Title As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Geometry As String = Xdo("getwindowgeometry", "--shell", Xdo("search", "--sync", "--name", """" & Title & """").Split(CChar(vbLf))(0))
+        Dim Geometry As String = Run("xdotool", "getwindowgeometry --shell " & Run("xdotool", "search --sync --name """ & Title & """").Split(CChar(vbLf))(0))
         Dim Value = Function(Name As String) CInt(Geometry.Split(CChar(vbLf)).First(Function(l) l.StartsWith(Name & "=")).Substring(Name.Length + 1))
-        Xdo("mousemove", CStr(Value("X") + X), CStr(Value("Y") + Y), "click", "1")
+        Run("xdotool", String.Format("mousemove {0} {1} click 1", Value("X") + X, Value("Y") + Y))
         Threading.Thread.Sleep(1000)
     End Sub
 
@@ -35,17 +29,18 @@ Public Class LCDTesterTests
             Dim Start As New ProcessStartInfo("mono", "LCDTester.exe") With {.WorkingDirectory = Folder, .UseShellExecute = False}
             Start.EnvironmentVariables("XDG_OPEN_LOG") = Log
             Using P As Process = Process.Start(Start)
-                Xdo("search", "--sync", "--name", """LCDTester by Bluebird Labs""")
+                Run("xdotool", "search --sync --name ""LCDTester by Bluebird Labs""")
                 Threading.Thread.Sleep(2000)
                 ClickAt("LCDTester by Bluebird Labs", 80, 15)
                 ClickAt("LCDTester by Bluebird Labs", 110, 40)
-                Xdo("search", "--sync", "--name", """^Update$""")
+                Run("xdotool", "search --sync --name ""^Update$""")
                 Threading.Thread.Sleep(1000)
-                Xdo("key", "Return")
+                Run("xdotool", "key Return")
                 Threading.Thread.Sleep(2000)
                 ClickAt("LCDTester by Bluebird Labs", 29, 15)
                 ClickAt("LCDTester by Bluebird Labs", 47, 40)
                 Assert.True(P.WaitForExit(20000), "File > Quit ends the program")
+                Assert.Equal(0, P.ExitCode)
             End Using
             Dim Installer As String = IO.Path.Combine(Folder, "LCDTesterUpd.exe")
             Assert.Equal("installer", IO.File.ReadAllText(Installer))
@@ -72,10 +67,9 @@ Public Class LCDTesterTests
                 ClickOn(L)
                 Assert.Equal(Expected, L.BackColor)
             Next
-            Dim KeyUp = Sub(K As Keys) GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(L, {New KeyEventArgs(K)})
-            KeyUp(Keys.Right)
+            Raise(L, "OnKeyUp", New KeyEventArgs(Keys.Right))
             Assert.Equal(Screen.AllScreens.Last.Bounds.Location, L.Location)
-            KeyUp(Keys.Escape)
+            Raise(L, "OnKeyUp", New KeyEventArgs(Keys.Escape))
             Assert.False(L.Visible)
             Assert.True(F.cmdBegin.Enabled)
 

@@ -33,6 +33,10 @@ Public Class LibLorbetoWinTests
             F.UpdateSplash("Loading data")
             Pump(0.5)
             Assert.Equal("Loading data", F.lblStatus.Text)
+            Using Shot As New Bitmap(F.lblApp.Width, F.lblApp.Height), G As Graphics = Graphics.FromImage(Shot)
+                G.CopyFromScreen(F.lblApp.PointToScreen(Point.Empty), Point.Empty, Shot.Size)
+                Assert.True(Enumerable.Range(0, Shot.Width).Any(Function(x) Enumerable.Range(0, Shot.Height).Any(Function(y) Shot.GetPixel(x, y).GetBrightness < 0.6)), "the title is painted")
+            End Using
             F.DoHide()
             Assert.False(F.Visible)
         End Using
@@ -118,6 +122,16 @@ Public Class LibLorbetoWinTests
             RunDialog(F, Sub()
                              Assert.Equal({"colour", "a & b"}, F.ListSubs.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                              Assert.False(F.ListSubs.Items(1).Checked)
+                             ' Refused pairs leave the dialog open; each dialog is disposed once answered.
+                             Dim Refusing As frmSubstitute = WithDialog(Of frmSubstitute)(Sub(D)
+                                                              For Each Look As String In {"", "x", " "}
+                                                                  D.txtLookfor.Text = Look : D.txtReplaceWith.Text = "x"
+                                                                  Assert.Single(AnswerMessageBoxes("OK", Sub() D.cmdOK.PerformClick()))
+                                                              Next
+                                                              D.cmdCancel.PerformClick()
+                                                          End Sub, Sub() F.cmdAdd.PerformClick())
+                             Assert.True(Refusing.IsDisposed)
+                             Assert.Equal({IO.Path.Combine(App.App.Path, "help", "index.htm")}, Opened(Sub() F.cmdHelp.PerformClick()))
                              WithDialog(Of frmSubstitute)(Sub(D)
                                                               D.txtLookfor.Text = "grey" : D.txtReplaceWith.Text = "gray"
                                                               D.cmdOK.PerformClick()
@@ -129,11 +143,12 @@ Public Class LibLorbetoWinTests
                              F.cmdRemove.PerformClick()
                              F.ListSubs.Items(1).Checked = True
                              F.ListSubs.FocusedItem = F.ListSubs.Items(1)
-                             WithDialog(Of frmSubstitute)(Sub(D)
+                             Dim Editing As frmSubstitute = WithDialog(Of frmSubstitute)(Sub(D)
                                                               Assert.Equal("a & b", D.txtLookfor.Text)
                                                               D.txtReplaceWith.Text = "d"
                                                               D.cmdOK.PerformClick()
-                                                          End Sub, Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.ListSubs, {EventArgs.Empty}))
+                                                          End Sub, Sub() Raise(F.ListSubs, "OnDoubleClick", EventArgs.Empty))
+                             Assert.True(Editing.IsDisposed)
                              ChooseFile(File, Sub() F.cmdExport.PerformClick())
                              F.cmdApply.PerformClick()
                          End Sub)
@@ -218,6 +233,9 @@ Public Class LibLorbetoWinTests
             Dim B As Bitmap = CType(Pic.Image, Bitmap)
             Assert.Equal(Color.Red.ToArgb, B.GetPixel(100, 90).ToArgb)
             Assert.True(Enumerable.Range(0, 30).Any(Function(x) B.GetPixel(x, 8).GetBrightness < 0.5))
+            cPic.Cls()
+            cPic.Line(0, 50, 199, 50, Color.Red)
+            Assert.Equal(Color.Red.ToArgb, CType(Pic.Image, Bitmap).GetPixel(100, 50).ToArgb)
 
             Dim cProgress As New clsProgress
             cProgress.ShowProgressPercentForced(Bar, 1, 4, Color.Blue)
@@ -298,49 +316,42 @@ Public Class LibLorbetoWinTests
     End Sub
 
     <Fact>
-    Public Sub WindowAndColumnsAreKeptBetweenRuns()
-        Dim File As String = IO.Path.GetTempFileName()
-        Dim S As New LibLorbetoWin.clsSettings, W As New clsSettingsWin(S)
-        Using F As New Form With {.StartPosition = FormStartPosition.Manual, .Left = 40, .Top = 50, .Width = 400, .Height = 300}, L As New ListView With {.View = View.Details}
-            L.Columns.Add("A", 100) : L.Columns.Add("B", 60)
-            F.Controls.Add(L)
-            F.Show()
-            L.Columns(0).Width = 140
-            L.Columns(1).DisplayIndex = 0
-            W.StoreWindowSettings("Main", F)
-            W.StoreColumnSettings("Main", L)
-        End Using
-        Using F As New Form With {.WindowState = FormWindowState.Maximized}
-            W.StoreWindowSettings("Max", F)
-        End Using
-        S.SaveSettings(File)
-        S.LoadSettings(File)
-        Using F As New Form With {.StartPosition = FormStartPosition.Manual}, L As New ListView With {.View = View.Details}, G As New Form
-            L.Columns.Add("A", 100) : L.Columns.Add("B", 60)
-            F.Controls.Add(L)
-            F.Show()
-            W.ReadWindowSettings("Main", F, False)
-            W.ReadColumnSettings("Main", L)
-            Assert.Equal(New Rectangle(40, 50, 400, 300), F.Bounds)
-            Assert.Equal(140, L.Columns(0).Width)
-            Assert.Equal(0, L.Columns(1).DisplayIndex)
-            W.ReadWindowSettings("Max", G)
+    Public Sub WindowJobKeepsPlaceSizeAndColumnsBetweenRuns()
+        Dim Kept As Rectangle, Columns As String = ""
+        For Each Run As Integer In {1, 2}
+            WithDialog(Of Form)(Sub(F)
+                                    Dim L As ListView = F.Controls.OfType(Of ListView).Single
+                                    If Run = 1 Then
+                                        F.Bounds = New Rectangle(40, 50, 400, 300)
+                                        L.Columns(0).Width = 140
+                                        L.Columns(1).DisplayIndex = 0
+                                    End If
+                                    Kept = F.Bounds : Columns = L.Columns(0).Width & "," & L.Columns(1).DisplayIndex
+                                    F.Close()
+                                End Sub, Sub() WinExample.Program.Main({"window"}))
+        Next
+        Assert.Equal(New Rectangle(40, 50, 400, 300), Kept)
+        Assert.Equal("140,0", Columns)
+        Using F As New Form With {.WindowState = FormWindowState.Maximized}, G As New Form
+            cSettingsW.StoreWindowSettings("Max", F)
+            cSettingsW.ReadWindowSettings("Max", G)
             Assert.Equal(FormWindowState.Maximized, G.WindowState)
-            W.ClearWindowSettings("Main")
-            Assert.False(W.IsSettingPresent("MainWindowLeft"))
         End Using
+        cSettingsW.ClearWindowSettings("Example")
+        Assert.False(cSettingsW.IsSettingPresent("ExampleWindowLeft"))
     End Sub
 
     <Fact>
-    Public Sub ExampleRunsAJobTheWayACallerDoes()
-        Dim Out As New IO.StringWriter, OldOut As IO.TextWriter = Console.Out
-        Console.SetOut(Out)
-        Try
-            Assert.Equal(0, WinExample.Program.Main({"menu"}))
-        Finally
-            Console.SetOut(OldOut)
-        End Try
-        Assert.Contains("Disabled: Open=False Quit=False", Out.ToString)
-        Assert.Contains("Enabled: Open=True Quit=True", Out.ToString)
+    Public Sub InstanceJobFindsAnotherCopyOfTheSameProgramOnly()
+        Dim Exe As String = """" & GetType(WinExample.Program).Assembly.Location & """"
+        Assert.Contains("AlreadyRunning=False", Run("mono", Exe & " instance"))
+        Using Other As Process = Process.Start(New ProcessStartInfo("mono", Exe & " delay 5") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Try
+                Threading.Thread.Sleep(1000)
+                Assert.Contains("AlreadyRunning=True", Run("mono", Exe & " instance"))
+            Finally
+                Other.Kill()
+            End Try
+        End Using
     End Sub
 End Class

@@ -20,16 +20,11 @@ Public Class LibSonarTests
     Public Sub ExampleKeepsAProjectInItsFile()
         Dim File As String = IO.Path.GetTempFileName()
         IO.File.Delete(File)
-        Dim Out As New IO.StringWriter
-        Dim OldOut As IO.TextWriter = Console.Out
-        Console.SetOut(Out)
-        Try
-            Assert.Equal(0, SonarExample.Program.Main({File, "add", "work", "Title=Wind & Rain", "Words=1200"}))
-            Assert.Equal(0, SonarExample.Program.Main({File, "find", "work", "wind & rain"}))
-        Finally
-            Console.SetOut(OldOut)
-        End Try
-        Dim Lines() As String = Out.ToString.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim Out As String = ConsoleOf(Sub()
+                                          Assert.Equal(0, SonarExample.Program.Main({File, "add", "work", "Title=Wind & Rain", "Words=1200"}))
+                                          Assert.Equal(0, SonarExample.Program.Main({File, "find", "work", "wind & rain"}))
+                                      End Sub)
+        Dim Lines() As String = Out.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal(Lines(0), Lines(1))
         Dim P As New clsProject
         Assert.True(P.CreateFromXML(IO.File.ReadAllText(File)))
@@ -78,7 +73,6 @@ Public Class LibSonarTests
         Subs.AddSub(New clsSub)
         Works.RemoveWorkByIndex(1) : Markets.RemoveMarketByIndex(1) : Subs.RemoveSubByIndex(1)
         Assert.Equal(0, Works.Count + Markets.Count + Subs.Count)
-        Works.RemoveWorkByIndex(1)
     End Sub
 
     <Fact>

@@ -23,27 +23,6 @@ Public Class ThemeTests
         Return T.colColours.ByKey(Name).Color.ToArgb
     End Function
 
-    ''' <summary>
-    ''' While Act runs, the first common dialog (colour or file dialog) that comes up is handed to
-    ''' Answer with the dialog object behind it.
-    ''' </summary>
-    Private Sub AnswerCommonDialog(ByVal Answer As Action(Of Form, CommonDialog), ByVal Act As Action)
-        Using T As New Timer With {.Interval = 100}
-            AddHandler T.Tick, Sub()
-                                   Dim D As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType.Name = "DialogForm")
-                                   If D Is Nothing Then Exit Sub
-                                   T.Stop()
-                                   Answer(D, CType(D.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(D), CommonDialog))
-                               End Sub
-            T.Start()
-            Act()
-        End Using
-    End Sub
-
-    Private Sub Click(ByVal D As Form, ByVal Text As String)
-        AllControls(D).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
-    End Sub
-
     <Fact>
     Public Sub EditorListsColoursByDescAndPreviewsEachOnTheOther()
         NewThemeFolder()
@@ -76,12 +55,12 @@ Public Class ThemeTests
             AddHandler F.ApplyTheme, Sub(T) Applied += 1
             RunDialog(F, Sub()
                              ' Text is shown. Cancel keeps its colour and the custom colours.
-                             AnswerCommonDialog(Sub(D, C) Click(D, "Cancel"), Sub() F.cmdSelectColour.PerformClick())
+                             AnswerCommonDialog(Sub(D, C) ButtonOf(D, "Cancel").PerformClick(), Sub() F.cmdSelectColour.PerformClick())
                              Assert.Equal(Black, Argb(Theme, "TextFG"))
                              Assert.Empty(Theme.CustomColours)
                              AnswerCommonDialog(Sub(D, C)
                                                     CType(C, ColorDialog).Color = Color.Red
-                                                    Click(D, "OK")
+                                                    ButtonOf(D, "OK").PerformClick()
                                                 End Sub, Sub() F.cmdSelectColour.PerformClick())
                              Assert.Equal(Red, Argb(Theme, "TextFG"))
                              Assert.Equal(Red, F.lblSample.ForeColor.ToArgb)

@@ -9,10 +9,10 @@ Imports Xunit
 ''' </summary>
 Public Module UI
     ''' <summary>
-    ''' Shows F as a dialog and runs Act inside its modal loop once it is shown. A failure in Act
-    ''' closes the dialog and is thrown from here.
+    ''' Shows F as a dialog (or runs Show, which shows it) and runs Act inside its modal loop once
+    ''' it is shown. A failure in Act closes the dialog and is thrown from here.
     ''' </summary>
-    Public Function RunDialog(ByVal F As Form, ByVal Act As Action) As DialogResult
+    Public Function RunDialog(ByVal F As Form, ByVal Act As Action, Optional ByVal Show As Action = Nothing) As DialogResult
         Dim Failure As Exception = Nothing
         AddHandler F.Shown, Sub() F.BeginInvoke(Sub()
                                                      Try
@@ -22,13 +22,13 @@ Public Module UI
                                                          F.Close()
                                                      End Try
                                                  End Sub)
-        RunDialog = F.ShowDialog()
+        If Show Is Nothing Then RunDialog = F.ShowDialog() Else Show() : RunDialog = F.DialogResult
         If Failure IsNot Nothing Then Throw New Exception("In the dialog: " & Failure.Message, Failure)
     End Function
 
     ''' <summary>
-    ''' While Act runs, every message box is answered with the button whose text (without "&amp;")
-    ''' is Answer, and the boxes' texts are returned in the order they came.
+    ''' While Act runs, every message box is answered with the button whose text is Answer, and
+    ''' the boxes' texts are returned in the order they came.
     ''' </summary>
     Public Function AnswerMessageBoxes(ByVal Answer As String, ByVal Act As Action) As List(Of String)
         Dim Seen As New List(Of String)
@@ -37,7 +37,7 @@ Public Module UI
                                    For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
                                        If F.GetType.Name.Contains("MessageBox") AndAlso F.Visible Then
                                            Seen.Add(AllText(F))
-                                           Dim B As Button = AllControls(F).OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = Answer)
+                                           Dim B As Button = ButtonOf(F, Answer)
                                            If B IsNot Nothing Then B.PerformClick() Else F.Close()
                                        End If
                                    Next
@@ -64,6 +64,13 @@ Public Module UI
     End Function
 
     ''' <summary>
+    ''' The button of F whose text (without "&amp;") is Text, or Nothing.
+    ''' </summary>
+    Public Function ButtonOf(ByVal F As Form, ByVal Text As String) As Button
+        Return AllControls(F).OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = Text)
+    End Function
+
+    ''' <summary>
     ''' Mono's message box draws its text itself and keeps it in a private field.
     ''' </summary>
     Private Function AllText(ByVal F As Form) As String
@@ -86,32 +93,95 @@ Public Module UI
     End Function
 
     ''' <summary>
+    ''' Calls Target's protected event method Method (OnClick, OnMouseDown...) with e, as a user's
+    ''' action does.
+    ''' </summary>
+    Public Sub Raise(ByVal Target As Object, ByVal Method As String, ByVal e As EventArgs)
+        Target.GetType.GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {e})
+    End Sub
+
+    ''' <summary>
     ''' A user's click on a control that has no PerformClick (a label, a link).
     ''' </summary>
     Public Sub ClickOn(ByVal C As Control)
         If TypeOf C Is LinkLabel Then
-            Dim L As LinkLabel = DirectCast(C, LinkLabel)
-            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(L, {New LinkLabelLinkClickedEventArgs(L.Links(0))})
+            Raise(C, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(DirectCast(C, LinkLabel).Links(0)))
         Else
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {EventArgs.Empty})
+            Raise(C, "OnClick", EventArgs.Empty)
         End If
     End Sub
+
+    ''' <summary>
+    ''' Runs Trigger; the first form that Find gives meanwhile (asked every 100 ms) is handed to
+    ''' Answer and returned.
+    ''' </summary>
+    Private Function WhenOpen(ByVal Find As Func(Of Form), ByVal Answer As Action(Of Form), ByVal Trigger As Action) As Form
+        Dim Found As Form = Nothing
+        Using Tick As New Timer With {.Interval = 100}
+            AddHandler Tick.Tick, Sub()
+                Found = Find()
+                If Found IsNot Nothing Then Tick.Stop() : Answer(Found)
+            End Sub
+            Tick.Start()
+            Trigger()
+        End Using
+        Return Found
+    End Function
 
     ''' <summary>
     ''' Runs Trigger, and Act on the first visible modal window of type T that it opens; that window.
     ''' </summary>
     Public Function WithDialog(Of T As Form)(ByVal Act As Action(Of T), ByVal Trigger As Action) As T
-        Dim Found As T = Nothing
-        Using Tick As New Timer With {.Interval = 100}
-            AddHandler Tick.Tick, Sub()
-                Found = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible And x.Modal)
-                If Found IsNot Nothing Then Tick.Stop() : Act(Found)
-            End Sub
-            Tick.Start()
-            Trigger()
-        End Using
+        Dim Found As Form = WhenOpen(Function() Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible And x.Modal), Sub(F) Act(CType(F, T)), Trigger)
         Assert.True(Found IsNot Nothing, GetType(T).Name & " did not open")
-        Return Found
+        Return CType(Found, T)
+    End Function
+
+    ''' <summary>
+    ''' While Act runs, the first common dialog (Mono's DialogForm: a colour or file dialog) that
+    ''' comes up is handed to Answer with the dialog object behind it; whether one came up.
+    ''' </summary>
+    Public Function AnswerCommonDialog(ByVal Answer As Action(Of Form, CommonDialog), ByVal Act As Action) As Boolean
+        Dim Owner = Function(D As Form) CType(D.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(D), CommonDialog)
+        Return WhenOpen(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.GetType.Name = "DialogForm"), Sub(D) Answer(D, Owner(D)), Act) IsNot Nothing
+    End Function
+
+    ''' <summary>
+    ''' Answers the file dialog that Trigger opens with Filename.
+    ''' </summary>
+    Public Sub ChooseFile(ByVal Filename As String, ByVal Trigger As Action)
+        Assert.True(AnswerCommonDialog(Sub(D, C)
+                                           AllControls(D).OfType(Of ComboBox).First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = Filename
+                                           If ButtonOf(D, "Save") IsNot Nothing Then ButtonOf(D, "Save").PerformClick() Else ButtonOf(D, "Open").PerformClick()
+                                       End Sub, Trigger), "the file dialog did not open")
+    End Sub
+
+    ''' <summary>
+    ''' Runs a program to its end, this thread keeping the windows going meanwhile; its output.
+    ''' </summary>
+    Public Function Run(ByVal Program As String, ByVal Args As String) As String
+        Using P As Process = Process.Start(New ProcessStartInfo(Program, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim Output = P.StandardOutput.ReadToEndAsync
+            Do Until P.HasExited
+                Pump(0.05)
+            Loop
+            Pump(0.3)
+            Return Output.Result
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' What Act writes to the console.
+    ''' </summary>
+    Public Function ConsoleOf(ByVal Act As Action) As String
+        Dim Out As New IO.StringWriter, OldOut As IO.TextWriter = Console.Out
+        Console.SetOut(Out)
+        Try
+            Act()
+        Finally
+            Console.SetOut(OldOut)
+        End Try
+        Return Out.ToString
     End Function
 
     Public Function FreePort() As Integer
@@ -138,24 +208,4 @@ Public Module UI
             End Try
         Next
     End Function
-
-    ''' <summary>
-    ''' Answers the file dialog (Mono's DialogForm) that Trigger opens with Filename.
-    ''' </summary>
-    Public Sub ChooseFile(ByVal Filename As String, ByVal Trigger As Action)
-        Dim Done As Boolean = False
-        Using Tick As New Timer With {.Interval = 100}
-            AddHandler Tick.Tick, Sub()
-                Dim D As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.GetType.Name = "DialogForm")
-                If D Is Nothing Then Exit Sub
-                Tick.Stop()
-                Done = True
-                AllControls(D).OfType(Of ComboBox).First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = Filename
-                AllControls(D).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" Or b.Text.Replace("&", "") = "Open").PerformClick()
-            End Sub
-            Tick.Start()
-            Trigger()
-        End Using
-        Assert.True(Done, "the file dialog did not open")
-    End Sub
 End Module

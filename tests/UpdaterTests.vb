@@ -57,21 +57,11 @@ Public Class UpdaterTests
     ''' </summary>
     Private Function Check(ByVal U As frmUpdater, ByVal Quiet As Boolean, ByVal Beta As Boolean, Optional ByVal Act As Action = Nothing) As List(Of String)
         Dim Events As New List(Of String)
-        Dim Failure As Exception = Nothing
         AddHandler U.NewVersionAvailable, Sub(V) Events.Add("New " & V)
         AddHandler U.Status, Sub(M) Events.Add(M)
         AddHandler U.InstallFile, Sub(F, N) Events.Add("Install " & IO.Path.Combine(F, N))
         AddHandler U.Finished, Sub() Events.Add("Finished")
-        AddHandler U.Shown, Sub() U.BeginInvoke(Sub()
-                                                     Try
-                                                         Act()
-                                                     Catch ex As Exception
-                                                         Failure = ex
-                                                         U.Close()
-                                                     End Try
-                                                 End Sub)
-        U.CheckForUpdate(Quiet, cWWW.GenVersionLink("Prog", Beta), cWWW.GenDetailsLink("Prog", Beta), If(Beta, "ProgBetaUpd.exe", "ProgUpd.exe"), SaveTo, "2.0.0.0", "Prog")
-        If Failure IsNot Nothing Then Throw New Exception("In the form: " & Failure.Message, Failure)
+        RunDialog(U, Act, Sub() U.CheckForUpdate(Quiet, cWWW.GenVersionLink("Prog", Beta), cWWW.GenDetailsLink("Prog", Beta), If(Beta, "ProgBetaUpd.exe", "ProgUpd.exe"), SaveTo, "2.0.0.0", "Prog"))
         Assert.Equal("Finished", Events.Last)
         Return Events
     End Function

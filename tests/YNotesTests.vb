@@ -71,24 +71,6 @@ Public Class YNotesTests
         WithDialog(Answer, Trigger)
     End Sub
 
-    Private Sub Raise(ByVal Target As Object, ByVal Method As String, ByVal e As EventArgs)
-        Target.GetType.GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {e})
-    End Sub
-
-    ''' <summary>
-    ''' Runs a program to its end, this thread keeping the windows going meanwhile; its output.
-    ''' </summary>
-    Private Function Run(ByVal Program As String, ByVal Args As String) As String
-        Using P As Process = Process.Start(New ProcessStartInfo(Program, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim Output = P.StandardOutput.ReadToEndAsync
-            Do Until P.HasExited
-                Pump(0.05)
-            Loop
-            Pump(0.3)
-            Return Output.Result
-        End Using
-    End Function
-
     <Fact>
     Public Sub StartShowsEachNoteWhereItWasLeftAndBacksUp()
         ' The third note, left off the 1280 x 1024 screen, is brought back onto it.
@@ -172,6 +154,11 @@ Public Class YNotesTests
             AnswerMessageBoxes("No", Sub() One.CloseToolStripMenuItem.PerformClick())
             Assert.True(One.Visible)
             Assert.Contains("Delete this note?", AnswerMessageBoxes("Yes", Sub() One.CloseToolStripMenuItem.PerformClick()).Single)
+            R.Main.ShowMainToolStripMenuItem.PerformClick()
+            R.Main.DeleteNoteToolStripMenuItem.PerformClick()
+            Pump(0.3)
+            Assert.False(Two.IsDisposed, "with no note chosen, none is deleted")
+            R.Main.ListView1.Items("5").Selected = True
             R.Main.ListView1.Items("5").Focused = True
             R.Main.DeleteNoteToolStripMenuItem.PerformClick()
             Pump(0.3)

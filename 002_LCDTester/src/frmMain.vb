@@ -44,6 +44,8 @@ Public Class frmMain
     ''' </summary>
     Private Sub ExitProg()
         cSettings.SaveSettings(SETTINGS_FILE)
+        ' End disposes nothing, so the update icon is hidden by hand.
+        NotifyUpdate.Visible = False
 
         If Not RunOnExit = "" Then cLog.AddAction("Running " & RunOnExit)
 

@@ -16,43 +16,49 @@ Public Module Program
         Select Case Job
             Case "about"
                 ' [hide-donate | register URL PROGNAME]
-                Dim F As New frmAbout
-                If Input.Length > 0 AndAlso Input(0) = "hide-donate" Then F.HideDonate()
-                If Input.Length > 2 AndAlso Input(0) = "register" Then F.ChangeDonateToRegister(Input(1), Input(2))
-                F.ShowDialog()
+                Using F As New frmAbout
+                    If Input.Length > 0 AndAlso Input(0) = "hide-donate" Then F.HideDonate()
+                    If Input.Length > 2 AndAlso Input(0) = "register" Then F.ChangeDonateToRegister(Input(1), Input(2))
+                    F.ShowDialog()
+                End Using
             Case "splash"
                 ' TITLE ABOUT STATUS...: each status shows for a second, then the splash hides
-                Dim F As New frmSplash(Input(0), Input(1))
-                F.Show()
-                For Each Status As String In Input.Skip(2)
-                    F.UpdateSplash(Status)
-                    cDelay.Delay(1)
-                Next
-                F.DoHide()
+                Using F As New frmSplash(Input(0), Input(1))
+                    F.Show()
+                    For Each Status As String In Input.Skip(2)
+                        F.UpdateSplash(Status)
+                        cDelay.Delay(1)
+                    Next
+                    F.DoHide()
+                End Using
             Case "password"
                 ' [confirm]
-                Dim F As New frmPassword(True, "Enter the password", Input.Contains("confirm"))
-                F.ShowDialog()
-                Console.WriteLine("Cancelled=" & F.Cancelled & " Remember=" & F.Remember & " Password=" & F.Password)
+                Using F As New frmPassword(True, "Enter the password", Input.Contains("confirm"))
+                    F.ShowDialog()
+                    Console.WriteLine("Cancelled=" & F.Cancelled & " Remember=" & F.Remember & " Password=" & F.Password)
+                End Using
             Case "fontsize"
-                Dim F As New frmSetFontSize
-                F.ShowDialog()
-                Console.WriteLine("UIFont=" & cUIFont.UIFont.Size & " OverrideFormFont=" & cSettings.sGet("OverrideFormFont", False))
+                Using F As New frmSetFontSize
+                    F.ShowDialog()
+                    Console.WriteLine("UIFont=" & cUIFont.UIFont.Size & " OverrideFormFont=" & cSettings.sGet("OverrideFormFont", False))
+                End Using
             Case "substitutions"
                 ' FILE: the pairs are read from it, edited, and written back
                 Dim Xml As String = ""
                 cFile.ReadTextAuto(Input(0), Xml, True)
-                Dim F As New frmSubstitutions(Xml)
-                If F.ShowDialog = DialogResult.OK Then cFile.WriteTextFile(Input(0), F.DataAsXML, True)
-                Console.Write(F.DataAsXML)
+                Using F As New frmSubstitutions(Xml)
+                    If F.ShowDialog = DialogResult.OK Then cFile.WriteTextFile(Input(0), F.DataAsXML, True)
+                    Console.Write(F.DataAsXML)
+                End Using
             Case "textviewer"
                 ' TEXT [MORE...]: the first replaces the text, the others are appended
-                Dim F As New frmTextViewer
-                F.DataToForm(Input(0))
-                For Each More As String In Input.Skip(1)
-                    F.AppendToForm(More)
-                Next
-                F.ShowDialog()
+                Using F As New frmTextViewer
+                    F.DataToForm(Input(0))
+                    For Each More As String In Input.Skip(1)
+                        F.AppendToForm(More)
+                    Next
+                    F.ShowDialog()
+                End Using
             Case "error"
                 ' MESSAGE [HELPPAGE]
                 Dim cErr As New clsShowError
@@ -84,46 +90,49 @@ Public Module Program
                 Console.Write(Net.DownloadToString(cSettings, Input(0)))
             Case "window"
                 ' A window with a list whose size, place and columns are kept between runs
-                Dim F As New Form With {.Text = "Kept window"}
-                Dim L As New ListView With {.View = View.Details, .Dock = DockStyle.Fill}
-                L.Columns.Add("Name", 120)
-                L.Columns.Add("Value", 80)
-                F.Controls.Add(L)
-                cSettingsW.ReadWindowSettings("Example", F, False)
-                cSettingsW.ReadColumnSettings("Example", L)
-                F.ShowDialog()
-                cSettingsW.StoreWindowSettings("Example", F)
-                cSettingsW.StoreColumnSettings("Example", L)
-                Console.WriteLine("Size=" & F.Width & "x" & F.Height & " Columns=" & L.Columns(0).Width & "," & L.Columns(1).Width)
+                Using F As New Form With {.Text = "Kept window", .StartPosition = FormStartPosition.Manual}
+                    Dim L As New ListView With {.View = View.Details, .Dock = DockStyle.Fill}
+                    L.Columns.Add("Name", 120)
+                    L.Columns.Add("Value", 80)
+                    F.Controls.Add(L)
+                    cSettingsW.ReadWindowSettings("Example", F, False)
+                    cSettingsW.ReadColumnSettings("Example", L)
+                    F.ShowDialog()
+                    cSettingsW.StoreWindowSettings("Example", F)
+                    cSettingsW.StoreColumnSettings("Example", L)
+                    Console.WriteLine("Size=" & F.Width & "x" & F.Height & " Columns=" & L.Columns(0).Width & "," & L.Columns(1).Width)
+                End Using
             Case "formfont"
                 ' FONTNAME: a window whose font menu lists the fonts, the current one ticked
-                Dim F As New Form With {.Text = "Form font"}
-                Dim Menu As New MenuStrip, mnuFont As New ToolStripMenuItem("Font")
-                Menu.Items.Add(mnuFont)
-                F.Controls.Add(Menu)
-                F.Controls.Add(New TextBox With {.Name = "txtSample", .Text = "Sample", .Top = 40})
-                Dim cFont As New clsFormFont
-                cFont.SetFormFont(F, New Font(Input(0), 11), True, True)
-                cFont.FillFontMenu(mnuFont)
-                cFont.TickCurrentFont(mnuFont)
-                F.ShowDialog()
-                Console.WriteLine("Font=" & F.Font.Name & " Ticked=" & String.Join(",", mnuFont.DropDownItems.Cast(Of ToolStripMenuItem).Where(Function(m) m.Checked).Select(Function(m) m.Text)))
+                Using F As New Form With {.Text = "Form font"}
+                    Dim Menu As New MenuStrip, mnuFont As New ToolStripMenuItem("Font")
+                    Menu.Items.Add(mnuFont)
+                    F.Controls.Add(Menu)
+                    F.Controls.Add(New TextBox With {.Name = "txtSample", .Text = "Sample", .Top = 40})
+                    Dim cFont As New clsFormFont
+                    cFont.SetFormFont(F, New Font(Input(0), 11), True, True)
+                    cFont.FillFontMenu(mnuFont)
+                    cFont.TickCurrentFont(mnuFont)
+                    F.ShowDialog()
+                    Console.WriteLine("Font=" & F.Font.Name & " Ticked=" & String.Join(",", mnuFont.DropDownItems.Cast(Of ToolStripMenuItem).Where(Function(m) m.Checked).Select(Function(m) m.Text)))
+                End Using
             Case "drawing"
                 ' DONE TOTAL TEXT...: a picture box with the text printed line by line and a progress bar
-                Dim F As New Form With {.Text = "Drawing", .Width = 420, .Height = 300}
-                Dim Pic As New PictureBox With {.Dock = DockStyle.Fill}, Bar As New PictureBox With {.Dock = DockStyle.Bottom, .Height = 24}
-                F.Controls.Add(Pic)
-                F.Controls.Add(Bar)
-                F.Show()
-                Dim cPic As New clsPicBox(Pic, Color.White)
-                For Each Line As String In Input.Skip(2)
-                    cPic.Print(Line)
-                Next
-                cPic.Line(10, 200, 200, 200, Color.Red)
-                Dim cProgress As New clsProgress
-                cProgress.ShowProgressPercentForced(Bar, CLng(Input(0)), CLng(Input(1)))
-                F.Hide()
-                F.ShowDialog()
+                Using F As New Form With {.Text = "Drawing", .Width = 420, .Height = 300}
+                    Dim Pic As New PictureBox With {.Dock = DockStyle.Fill}, Bar As New PictureBox With {.Dock = DockStyle.Bottom, .Height = 24}
+                    F.Controls.Add(Pic)
+                    F.Controls.Add(Bar)
+                    F.Show()
+                    Dim cPic As New clsPicBox(Pic, Color.White)
+                    For Each Line As String In Input.Skip(2)
+                        cPic.Print(Line)
+                    Next
+                    cPic.Line(10, 200, 200, 200, Color.Red)
+                    Dim cProgress As New clsProgress
+                    cProgress.ShowProgressPercentForced(Bar, CLng(Input(0)), CLng(Input(1)))
+                    F.Hide()
+                    F.ShowDialog()
+                End Using
             Case "print"
                 ' TEXT: printed through a preview controller; prints the number of pages
                 Dim Doc As New Drawing.Printing.PrintDocument

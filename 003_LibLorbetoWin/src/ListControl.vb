@@ -398,7 +398,7 @@ Public Class ListControl
                 If Not C Is Nothing Then
                     s = C.Text
                     If colnum < Widths.Count Then
-                        If C.FG.IsEmpty Then FGBrush = DefaultBrush Else FGBrush = New SolidBrush(C.FG)
+                        If C.FG.IsEmpty Then FGBrush = New SolidBrush(Row.FG) Else FGBrush = New SolidBrush(C.FG)
                         ' The cell background is painted over the row background filled above.
                         If Not C.BG.IsEmpty Then G.FillRectangle(New SolidBrush(C.BG), colStart, rowStart, Widths(colnum).Width, MyFont.Height + 2)
                         Dim xOffset = GetOffset(colnum, G.MeasureString(s, MyFont).Width, C.Alignment)

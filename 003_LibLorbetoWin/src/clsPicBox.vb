@@ -218,6 +218,7 @@ Public Class clsPicBox
     ''' </summary>
     Sub Cls()
         CreateB()
+        G = Graphics.FromImage(B)
         PictureBox1.Image = B
     End Sub
 

@@ -93,6 +93,7 @@ Public Class frmSubstitutions
         If f.ShowDialog = Windows.Forms.DialogResult.OK Then
             AddSub(f.txtLookfor.Text, f.txtReplaceWith.Text)
         End If
+        f.Dispose()
     End Sub
 
 
@@ -191,6 +192,7 @@ Public Class frmSubstitutions
                 FillList()
             End If
         End With
+        frmedit.Dispose()
 
     End Sub
 
@@ -223,7 +225,7 @@ Public Class frmSubstitutions
 
     Private Sub cmdHelp_Click(sender As Object, e As EventArgs) Handles cmdHelp.Click
         Dim cHelp As New clsHelp
-        cHelp.ShowHelp("substitutions.htm")
+        cHelp.ShowHelp()
     End Sub
 
     ''' <summary>

@@ -484,7 +484,7 @@ L0:
 
         Dim Item As ListViewItem = ListView1.FocusedItem
         Dim iID As Integer
-        If Item IsNot Nothing Then
+        If Item IsNot Nothing AndAlso Item.Selected Then
             iID = Item.Name
             For Each fNote As frmNote In My.Application.OpenForms.OfType(Of frmNote).ToList
                 If fNote.ID = iID Then DeleteNote(cNotes.ItemByID(iID), fNote)
