@@ -318,6 +318,8 @@ Public Class LibLorbetoWinTests
     <Fact>
     Public Sub WindowJobKeepsPlaceSizeAndColumnsBetweenRuns()
         Dim Kept As Rectangle, Columns As String = ""
+        ' The example keeps its settings in a new data folder.
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName))
         For Each Run As Integer In {1, 2}
             WithDialog(Of Form)(Sub(F)
                                     Dim L As ListView = F.Controls.OfType(Of ListView).Single
@@ -330,6 +332,7 @@ Public Class LibLorbetoWinTests
                                     F.Close()
                                 End Sub, Sub() WinExample.Program.Main({"window"}))
         Next
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
         Assert.Equal(New Rectangle(40, 50, 400, 300), Kept)
         Assert.Equal("140,0", Columns)
         Using F As New Form With {.WindowState = FormWindowState.Maximized}, G As New Form
