@@ -31,7 +31,6 @@ Public Class ListControl
     Private Widths As New List(Of SizeF)
     Private MyFont As New Font("Segoe UI", 12, FontStyle.Bold)
     Private HeaderBrush As New SolidBrush(clr_DefaultHeaderFG)
-    Private DefaultBrush As New SolidBrush(clr_DefaultGridFG)
     Private BorderLess As Boolean = False
 
     'Sorting
@@ -382,7 +381,8 @@ Public Class ListControl
     Private Sub DrawRow(G As Graphics, RowNumber As Integer, Row As clsRow)
         Try
             Dim s As String = ""
-            Dim FGBrush As Brush = New SolidBrush(Row.FG)
+            Dim RowBrush As Brush = New SolidBrush(Row.FG)
+            Dim FGBrush As Brush
 
             G.TextRenderingHint = Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
             G.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
@@ -398,7 +398,7 @@ Public Class ListControl
                 If Not C Is Nothing Then
                     s = C.Text
                     If colnum < Widths.Count Then
-                        If C.FG.IsEmpty Then FGBrush = New SolidBrush(Row.FG) Else FGBrush = New SolidBrush(C.FG)
+                        If C.FG.IsEmpty Then FGBrush = RowBrush Else FGBrush = New SolidBrush(C.FG)
                         ' The cell background is painted over the row background filled above.
                         If Not C.BG.IsEmpty Then G.FillRectangle(New SolidBrush(C.BG), colStart, rowStart, Widths(colnum).Width, MyFont.Height + 2)
                         Dim xOffset = GetOffset(colnum, G.MeasureString(s, MyFont).Width, C.Alignment)
