@@ -139,7 +139,7 @@ Public Class clsReport
 
     Public Sub CloseDiv()
         SB.AppendLine("</div>")
-        mvarDivOpenCount += 1
+        mvarDivOpenCount -= 1
     End Sub
 
 #Region "Tables"
@@ -229,6 +229,7 @@ Public Class clsReport
         OpenCell(TDOptions)
         SB.Append("<font color=gray>")
         AddText(CellText)
+        SB.Append("</font>")
         CloseCell()
     End Sub
 
@@ -469,9 +470,8 @@ AddIt:  SB.AppendLine(TextString)
 
     Public ReadOnly Property TableWidth() As Integer
         Get
-            ' CInt throws while the width holds a percentage such as "'50%'", so this is valid
-            ' only for pixel widths.
-            TableWidth = CInt(mvarTableWidth)
+            ' A percentage such as "'50%'" gives its number, 50.
+            TableWidth = CInt(Val(mvarTableWidth.Replace("'", "")))
         End Get
     End Property
 

@@ -187,6 +187,7 @@ Public Class clsReportAsHtml
         OpenCell(TDOptions)
         SB.Append("<font color=gray>")
         AddText(CellText)
+        SB.Append("</font>")
         CloseCell()
     End Sub
     Public Sub PageBreak()
@@ -235,7 +236,7 @@ Public Class clsReportAsHtml
         End If
 
         If FontSize <> 0 Then
-            SB.AppendLine("<font size+=" & FontSize & ">" & TextString & "</font>")
+            SB.AppendLine("<font size=" & Format(FontSize, "+0;-0") & ">" & TextString & "</font>")
         Else
             SB.AppendLine(TextString)
         End If
@@ -343,7 +344,8 @@ Public Class clsReportAsHtml
     End Function
     Public ReadOnly Property TableWidth As Integer
         Get
-            TableWidth = CInt(mvarTableWidth)
+            ' A percentage such as "'50%'" gives its number, 50.
+            TableWidth = CInt(Val(mvarTableWidth.Replace("'", "")))
         End Get
     End Property
     Public Overrides Function ToString() As String
