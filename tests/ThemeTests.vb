@@ -132,6 +132,14 @@ Public Class ThemeTests
                              Theme.colColours.ByKey("TextFG").Color = Color.Blue
                              F.cmdApply.PerformClick()
                              Assert.Equal(2, Applied.Count)
+
+                             ' A save that fails says so, and the dialog stays open.
+                             IO.File.Delete(THEMEFILE)
+                             IO.Directory.CreateDirectory(THEMEFILE)
+                             Assert.Single(AnswerMessageBoxes("OK", Sub() F.cmdOkay.PerformClick()))
+                             Assert.True(F.Visible)
+                             Assert.Equal(2, Applied.Count)
+                             IO.Directory.Delete(THEMEFILE)
                              F.cmdOkay.PerformClick()
                          End Sub)
             Assert.Equal(DialogResult.OK, Result)

@@ -138,13 +138,14 @@ Public Class frmTheme
 
         Try
             ' The file name is built from THEMEFOLDER and ThemeFileRoot. If saving fails, the
-            ' error is dropped and the dialog still closes with OK.
+            ' error is shown and the dialog stays open.
             mvarLocalTheme.SaveTheme(LibLorbetoControls.modThemeSubs.GenerateThemeFile(THEMEFOLDER, mvarLocalTheme.ThemeFileRoot))
             cSettingsW.StoreWindowSettings("ThemeForm", Me)
             RaiseEvent ApplyTheme(mvarLocalTheme)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+            Exit Sub
         End Try
         Me.DialogResult = DialogResult.OK
         ' Hidden rather than closed, so the caller can still read ThemeSelected.
@@ -166,7 +167,7 @@ Public Class frmTheme
                 ' Restyles this dialog as well as the host.
                 mvarLocalTheme.SetTheme(Me)
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End If
 
