@@ -227,7 +227,7 @@ Public Class LibLorbetoWinTests
     <Fact>
     Public Sub PictureBoxAndProgressBarsAreDrawn()
         Using Pic As New PictureBox With {.Width = 200, .Height = 100}, Bar As New PictureBox With {.Width = 200, .Height = 20, .BackColor = Color.White}
-            Dim cPic As New clsPicBox(Pic, Color.White)
+            Dim cPic As New clsPicBox(Pic, Color.LightYellow)
             cPic.Print("Text;")
             Assert.True(cPic.CurrentX > 0 And cPic.CurrentY = 0)
             cPic.Print("")
@@ -239,6 +239,7 @@ Public Class LibLorbetoWinTests
             cPic.Cls()
             cPic.Line(0, 50, 199, 50, Color.Red)
             Assert.Equal(Color.Red.ToArgb, CType(Pic.Image, Bitmap).GetPixel(100, 50).ToArgb)
+            Assert.Equal(Color.LightYellow.ToArgb, CType(Pic.Image, Bitmap).GetPixel(100, 90).ToArgb)
 
             Dim cProgress As New clsProgress
             cProgress.ShowProgressPercentForced(Bar, 1, 4, Color.Blue)

@@ -35,7 +35,7 @@ Public Module cDelay
             Next
 
         Catch ex As Exception
-
+            cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
         End Try
 
     End Sub
@@ -54,7 +54,8 @@ Public Module cDelay
     Public Sub RegularDoEvents()
         ' To be called within loops to improve responsiveness, with low impact
         ' vs calling DoEvents on every loop
-        If DateAndTime.Timer > c Then
+        ' After midnight Timer starts again from 0, below a threshold set before it.
+        If DateAndTime.Timer > c Or c - DateAndTime.Timer > 0.3 Then
             Application.DoEvents()
             ' Pumps at most once every 0.3 seconds of Timer.
             c = DateAndTime.Timer + 0.3

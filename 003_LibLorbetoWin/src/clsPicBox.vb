@@ -33,6 +33,7 @@ Public Class clsPicBox
         G.CompositingQuality = CompositingQuality.HighQuality
         G.TextRenderingHint = TextRenderingHint.AntiAlias
         G.Clear(BackgroundColour)
+        mvarBackColor = BackgroundColour
         PicBox.Image = B
 
         ' Set through the property so that LineSpacing is computed. This must happen before
@@ -140,6 +141,7 @@ Public Class clsPicBox
         End Get
         Set(value As Color)
             mvarForeColor = value
+            mvarBrush.Dispose()
             mvarBrush = New SolidBrush(mvarForeColor)
         End Set
     End Property
@@ -214,12 +216,16 @@ Public Class clsPicBox
     End Property
 
     ''' <summary>
-    ''' CurrentX and CurrentY are not reset here.
+    ''' A new bitmap in the background colour. CurrentX and CurrentY are not reset here.
     ''' </summary>
     Sub Cls()
+        Dim OldB As Bitmap = B
+        G.Dispose()
         CreateB()
         G = Graphics.FromImage(B)
+        G.Clear(mvarBackColor)
         PictureBox1.Image = B
+        OldB.Dispose()
     End Sub
 
     ReadOnly Property Width As Integer
@@ -332,11 +338,17 @@ Public Class clsPicBox
     Sub Line(X1 As Integer, Y1 As Integer, X2 As Integer, Y2 As Integer, LineColour As Color, Optional Box As Boolean = False, Optional Filled As Boolean = False)
         Try
             If Box Then
-                G.DrawRectangle(New Pen(LineColour), X1, Y1, X2 - X1, Y2 - Y1)
+                Using P As New Pen(LineColour)
+                    G.DrawRectangle(P, X1, Y1, X2 - X1, Y2 - Y1)
+                End Using
             ElseIf Filled Then
-                G.FillRectangle(New SolidBrush(mvarFillColor), X1, Y1, X2 - X1, Y2 - Y1)
+                Using Brush As New SolidBrush(mvarFillColor)
+                    G.FillRectangle(Brush, X1, Y1, X2 - X1, Y2 - Y1)
+                End Using
             Else
-                G.DrawLine(New Pen(LineColour), X1, Y1, X2, Y2)
+                Using P As New Pen(LineColour)
+                    G.DrawLine(P, X1, Y1, X2, Y2)
+                End Using
             End If
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)

@@ -135,7 +135,8 @@ Public Class clsProgress
     Private Sub ShowProgress(ByVal Pic1 As PictureBox, ByVal CurrentValue As Double, ByVal Maxvalue As Double, ByVal TextString As String, ByVal ShowPercent As Boolean, ByVal ForceShow As Boolean, ByVal TextColour As Color, ByVal BarColour As Color, ByVal BGColor As Color)
         Static i As Single
         If Not ForceShow Then
-            If DateAndTime.Timer < i Then Exit Sub
+            ' After midnight Timer starts again from 0, below a window set before it.
+            If DateAndTime.Timer < i And i - DateAndTime.Timer <= 0.15 Then Exit Sub
         End If
 
         Try
@@ -157,7 +158,9 @@ Public Class clsProgress
             x = CSng(Pic1.Width * Value)
             g.Clear(BGColor)
             If Value > 0 Then
-                g.FillRectangle(New SolidBrush(BarColour), 0, 0, x, Pic1.Height)
+                Using Brush As New SolidBrush(BarColour)
+                    g.FillRectangle(Brush, 0, 0, x, Pic1.Height)
+                End Using
             End If
             ' The bar becomes the background image first, so the centred text is drawn over it and
             ' is not cleared.

@@ -116,7 +116,7 @@ Public Class clsSettingsWin
                 ' Example: bounds left 1920, working width 1920 and form width 800 give Left =
                 ' 1920 + 560 = 2480. The division yields a Double that is converted on assignment.
                 Form1.Left = oScreen.Bounds.Left + (oScreen.WorkingArea.Width - Form1.Width) / 2
-                Form1.Top = (oScreen.WorkingArea.Height - Form1.Height) / 2
+                Form1.Top = oScreen.Bounds.Top + (oScreen.WorkingArea.Height - Form1.Height) / 2
             Else
                 'Restore the window pos and size
                 Form1.Top = iTop
