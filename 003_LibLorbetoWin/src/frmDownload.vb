@@ -153,6 +153,10 @@ Public Class frmDownload
                     RaiseEvent FTPErrorMsg("Could not change directory to " & SourceFolder & " (" & FTPErrorMessage & ")")
                 End If
 
+                Try
+                    cFTP.CloseConnection()
+                Catch
+                End Try
 
                 Me.Hide()
                 Exit Function
@@ -166,7 +170,7 @@ Public Class frmDownload
         ' A first entry of "*" downloads the whole source folder. Every other entry is then
         ' ignored and the per-file loop is skipped.
         If FileNames.Count > 0 AndAlso FileNames.Item(1).ToString = "*" Then
-            cFTP.DownloadFolder(SourceFolder, DestFolder, False)
+            If Not cFTP.DownloadFolder(SourceFolder, DestFolder, False) Then FTPError = True
             blnDownLoadDirectory = True
         End If
 
@@ -236,9 +240,9 @@ Public Class frmDownload
 
 
                             ' The retry is a full new call, so it reconnects, resets the flags and
-                            ' clears the form before going on.
+                            ' clears the form; its result and its FTPFinished stand for this call.
                             DoDownload = DoDownload(SiteName, SourceFolder, FileNames, DestFolder, AsciiDownload, Silent)
-                            Exit For
+                            Exit Function
 
                         Else
                             RaiseEvent FTPFinished()
