@@ -85,7 +85,8 @@ Public Class FtpTests
 
     ''' <summary>
     ''' "*" takes the relative source folder from the login folder, though DoDownload has already
-    ''' changed into it, and brings its subfolders too.
+    ''' changed into it, and brings its subfolders too. A folder that cannot be written is no
+    ''' success.
     ''' </summary>
     <Fact>
     Public Sub StarFetchesTheWholeFolder()
@@ -95,6 +96,7 @@ Public Class FtpTests
         Assert.Equal(Served("big.bin"), IO.File.ReadAllBytes(IO.Path.Combine(Dest, "big.bin")))
         Assert.Equal("deep", IO.File.ReadAllText(IO.Path.Combine(Dest, "sub", "c.txt")))
         Assert.Equal("Finished", Events.Last)
+        Assert.False(Download("local", "pub", IO.Path.Combine(Dest, "big.bin"), True, New List(Of String), "*"))
     End Sub
 
     <Theory>
@@ -119,6 +121,47 @@ Public Class FtpTests
         Assert.Equal(2, Boxes.Count)
         Assert.Contains("Could not connect to 127.0.0.1 (Code: 530", Boxes(0))
         Assert.Contains("Failed on second attempt to connect to 127.0.0.1", Boxes(1))
+    End Sub
+
+    ''' <summary>
+    ''' A file missing on the server, and Retry: the retry's result is the result, and the job
+    ''' finishes once. Meanwhile either the file is put there or the login stops working.
+    ''' </summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub NotSilentARetriedDownloadGivesTheRetrysResult(ByVal RetryWorks As Boolean)
+        cSites.AddSite(New clsSite With {.Name = "retry", .Address = "127.0.0.1", .Port = S.Port, .Login = "user", .Password = "pass", .DefaultDest = "pub"})
+        Dim Names As New clsCollection(Of String)
+        Names.Add("late.txt")
+        Dim Result As Boolean = Not RetryWorks
+        Dim Finished As Integer = 0
+        Using F As New frmDownload
+            AddHandler F.FTPErrorMsg, Sub(m)
+                                          If RetryWorks Then IO.File.WriteAllText(IO.Path.Combine(S.Root, "srv", "pub", "late.txt"), "late") Else cSites.SiteByName("retry").Password = "nope"
+                                      End Sub
+            AddHandler F.FTPFinished, Sub() Finished += 1
+            F.Show()
+            AnswerMessageBoxes("Retry", Sub() Result = F.DoDownload("retry", "", Names, IO.Path.Combine(S.Root, "late"), False, False))
+        End Using
+        IO.File.Delete(IO.Path.Combine(S.Root, "srv", "pub", "late.txt"))
+        Assert.Equal(RetryWorks, Result)
+        Assert.True(Finished <= 1, "FTPFinished raised " & Finished & " times")
+    End Sub
+
+    ''' <summary>
+    ''' Edit on a site in the sites list, then Cancel: the site stays as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub SitesListCancelledEditKeepsTheSite()
+        cSites.AddSite(New clsSite With {.Name = "kept", .Address = "kept.example", .Login = "me"})
+        Using F As New LibLorbetoWin.frmMain
+            F.Show()
+            F.ListView1.Items.Cast(Of ListViewItem).First(Function(x) x.Text = "kept").Focused = True
+            WithDialog(Of frmSite)(Sub(D) D.cmdCancel.PerformClick(), Sub() F.EditSelectedToolStripMenuItem.PerformClick())
+        End Using
+        Assert.Equal("kept.example", New clsSites().SiteByName("kept").Address)
+        cSites.RemoveSite("kept")
     End Sub
 
     ''' <summary>
@@ -159,5 +202,22 @@ Public Class FtpTests
             Assert.True(F.DoUpload("local", "", Files, False, True))
         End Using
         Assert.Equal("up", IO.File.ReadAllText(IO.Path.Combine(S.Root, "srv", "pub", "up.txt")))
+    End Sub
+
+    ''' <summary>
+    ''' A site without a login, or a file that is not there, is no success.
+    ''' </summary>
+    <Theory>
+    <InlineData("blank", "up2.txt")>
+    <InlineData("local", "gone.txt")>
+    Public Sub UploadFailuresReturnFalse(ByVal Site As String, ByVal Name As String)
+        cSites.AddSite(New clsSite With {.Name = "blank", .Address = "127.0.0.1", .Port = S.Port, .Login = "", .Password = "pass"})
+        IO.File.WriteAllText(IO.Path.Combine(S.Root, "up2.txt"), "up")
+        Dim Files As New clsCollection(Of String)
+        Files.Add(IO.Path.Combine(S.Root, Name))
+        Using F As New frmUpload
+            F.Show()
+            Assert.False(F.DoUpload(Site, "", Files, False, True))
+        End Using
     End Sub
 End Class

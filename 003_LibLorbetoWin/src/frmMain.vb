@@ -78,6 +78,9 @@ Class frmMain
         s.Fill(oSite)
         If s.ShowDialog = DialogResult.OK Then
             FillSites()
+        Else
+            ' Cancelled: the site, unchanged, goes back.
+            cSites.AddSite(oSite)
         End If
     End Sub
 

@@ -32,18 +32,20 @@ Friend Class frmUpload
     End Sub
 
     ''' <summary>
-    ''' Returns False when the connection or the directory change fails, or when an exception
-    ''' escapes. An empty DestFolder falls back to the site's DefaultDest.
+    ''' Returns False when the site details are incomplete, when the connection, the directory
+    ''' change or a file fails, or when an exception escapes. An empty DestFolder falls back to
+    ''' the site's DefaultDest.
     ''' </summary>
     Public Function DoUpload(SiteName As String, DestFolder As String, FilesWithPaths As clsCollection(Of String), AsciiUpload As Boolean, Silent As Boolean) As Boolean
         Dim colExtendedFiles As ObjectModel.Collection(Of IO.FileInfo)
+
+        Dim cFTP As clsFTPFluent = New clsFTPFluent
 
         Try
             ' Cleared at the start of each run, so a halt requested earlier does not carry over.
             Halt = False
             DoUpload = False
 
-            Dim cFTP As clsFTPFluent = New clsFTPFluent
             AddHandler cFTP.TransferProgress, AddressOf cFTP_TransferProgress
             AddHandler cFTP.TransferringFile, AddressOf cFTP_TransferringFile
 
@@ -76,6 +78,7 @@ Friend Class frmUpload
             ' If any of address, login or password is blank, no connection is attempted, but the
             ' run still reaches the cleanup below and raises FTPFinished.
             If cNewSite.Address = "" Or cNewSite.Login = "" Or cNewSite.Password = "" Then
+                FTPError = True
                 FTPErrorMessage = "Site details incomplete - " & SiteName & " - upload failed."
                 cLog.LogEvent(FTPErrorMessage)
                 If Silent = False Then
@@ -95,13 +98,17 @@ Friend Class frmUpload
 
                 If Not cFTP.OpenConnection(cNewSite.Address, cNewSite.Port, cNewSite.Login, cNewSite.Password, blnUseSSL) Then
                     If Silent = True Then
-                        RaiseEvent FTPErrorMsg(FTPErrorMessage)
+                        RaiseEvent FTPErrorMsg("Could not connect to " & cNewSite.Address)
                         Me.Hide()
                         Exit Function
                     Else
                         If MsgBox("Could not connect to " & cNewSite.Address & " (" & FTPErrorMessage & ")", MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then
                             Try
-                                cFTP.OpenConnection(cNewSite.Address, cNewSite.Port, cNewSite.Login, cNewSite.Password, blnUseSSL)
+                                If Not cFTP.OpenConnection(cNewSite.Address, cNewSite.Port, cNewSite.Login, cNewSite.Password, blnUseSSL) Then
+                                    MsgBox("Failed on second attempt to connect to " & cNewSite.Address)
+                                    Me.Hide()
+                                    Exit Function
+                                End If
                             Catch ex As Exception
                                 FTPErrorMessage = ex.Message
                                 cLog.LogEvent(FTPErrorMessage)
@@ -128,6 +135,10 @@ Friend Class frmUpload
                         Else
                             MsgBox("Could not change directory to " & DestFolder & " (" & FTPErrorMessage & ")")
                         End If
+                        Try
+                            cFTP.CloseConnection()
+                        Catch
+                        End Try
                         Me.Hide()
                         Exit Function
                     End Try
@@ -146,6 +157,7 @@ Friend Class frmUpload
                 End Try
 
                 If Not cFTP.UploadFiles(colExtendedFiles, DestFolder) Then
+                    FTPError = True
                     If Not Silent Then MsgBox("Error uploading one or more files.")
                 End If
             End If
@@ -171,6 +183,10 @@ Friend Class frmUpload
 
         Catch ex As Exception
             ' FTPFinished is not raised on this path.
+            Try
+                cFTP.CloseConnection()
+            Catch
+            End Try
             RaiseEvent FTPErrorMsg(ex.Message)
             Me.Hide()
 
