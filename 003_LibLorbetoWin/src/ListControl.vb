@@ -181,7 +181,9 @@ Public Class ListControl
             Dim NewHeight As Integer = GetRequiredHeaderHeight()
             Dim newWidth As Integer = GetRequiredWidth()
 
+            Dim OldHB As Bitmap = HB
             HB = New Bitmap(newWidth, NewHeight)
+            OldHB.Dispose()
 
 
         Catch ex As Exception
@@ -195,14 +197,16 @@ Public Class ListControl
             Dim NewHeight As Integer = GetRequiredBodyHeight()
             Dim newWidth As Integer = GetRequiredWidth()
 
+            Dim OldB As Bitmap = B
             B = New Bitmap(newWidth, NewHeight)
+            OldB.Dispose()
             PaintGrid()
             ' Header height comes from HB, which DrawGrid resizes before the body, so the reported
             ' height is current.
             If BorderLess Then RaiseEvent FrameFit(HeaderHeight() + B.Height, B.Width)
 
         Catch ex As Exception
-
+            cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod())
         End Try
     End Sub
 
@@ -390,7 +394,9 @@ Public Class ListControl
             ' No header offset is needed here: the body image starts at its own top, and PaintGrid
             ' places it below the header.
             Dim rowStart As Single = (MyFont.Height) * RowNumber
-            G.FillRectangle(New SolidBrush(Row.BG), 0, rowStart, B.Width, MyFont.Height + 2)
+            Using BGBrush As New SolidBrush(Row.BG)
+                G.FillRectangle(BGBrush, 0, rowStart, B.Width, MyFont.Height + 2)
+            End Using
             Dim colnum As Integer = 0
             For Each C As clsCell In Row.Cells
                 ' A missing cell is left blank but still takes its column's room.
@@ -400,14 +406,20 @@ Public Class ListControl
                     If colnum < Widths.Count Then
                         If C.FG.IsEmpty Then FGBrush = RowBrush Else FGBrush = New SolidBrush(C.FG)
                         ' The cell background is painted over the row background filled above.
-                        If Not C.BG.IsEmpty Then G.FillRectangle(New SolidBrush(C.BG), colStart, rowStart, Widths(colnum).Width, MyFont.Height + 2)
+                        If Not C.BG.IsEmpty Then
+                            Using CellBrush As New SolidBrush(C.BG)
+                                G.FillRectangle(CellBrush, colStart, rowStart, Widths(colnum).Width, MyFont.Height + 2)
+                            End Using
+                        End If
                         Dim xOffset = GetOffset(colnum, G.MeasureString(s, MyFont).Width, C.Alignment)
                         G.DrawString(s, MyFont, FGBrush, colStart + xOffset, rowStart)
+                        If FGBrush IsNot RowBrush Then FGBrush.Dispose()
                     End If
                 End If
                 colStart += (Widths(colnum).Width + (WidthPadding / 2))
                 colnum += 1
             Next
+            RowBrush.Dispose()
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod())
         End Try
@@ -444,6 +456,7 @@ Public Class ListControl
         End Try
     End Sub
     Private Sub CreateBackground()
+        Dim OldImage As Image = PicDisplay.BackgroundImage
         Try
             ' A zero client size makes Bitmap throw, so a 50 by 50 image is used instead.
             PicDisplay.BackgroundImage = New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height)
@@ -452,6 +465,7 @@ Public Class ListControl
         Catch ex As Exception
             PicDisplay.BackgroundImage = New Bitmap(50, 50)
         End Try
+        If OldImage IsNot Nothing Then OldImage.Dispose()
     End Sub
 
     ''' <summary>
