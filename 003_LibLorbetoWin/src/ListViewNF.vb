@@ -9,21 +9,21 @@ Public Class ListViewNF : Inherits ListView
 
         ' Double buffering stops flicker on redraw.
         SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer, True)
-        SetStyle(ControlStyles.EnableNotifyMessage, True) ' Intercept system-drawn items, without WndProc
+        SetStyle(ControlStyles.EnableNotifyMessage, True)
         SetStyle(ControlStyles.SupportsTransparentBackColor, True)
 
     End Sub
 
     ''' <summary>
-    ''' Override OnNotifyMessage to skip background erasing
+    ''' Override WndProc to skip background erasing
     ''' </summary>
     ''' <param name="m"></param>
-    ''' <remarks>Instead of WndProc, which is somehow ignored in IDE but works in build</remarks>
-    Protected Overrides Sub OnNotifyMessage(m As Message)
+    ''' <remarks>OnNotifyMessage only sees a message after it has been handled, so it cannot stop one</remarks>
+    Protected Overrides Sub WndProc(ByRef m As Message)
 
         ' Message 20 is never passed to the base handler. Every other message is.
         If Not m.Msg = 20 Then
-            MyBase.OnNotifyMessage(m)
+            MyBase.WndProc(m)
         End If
     End Sub
 
@@ -45,8 +45,10 @@ Public Class ListViewNF : Inherits ListView
 
             ' The header background and text are both passed through DimOrBrighten by 5, so
             ' headers stand apart from the list colours.
-            e.Graphics.FillRectangle(New SolidBrush(DimOrBrighten(BackColor, 5)), e.Bounds)
-            e.Graphics.DrawString(e.Header.Text, e.Font, New SolidBrush(DimOrBrighten(e.ForeColor, 5)), e.Bounds, sf)
+            Using BG As New SolidBrush(DimOrBrighten(BackColor, 5)), FG As New SolidBrush(DimOrBrighten(e.ForeColor, 5))
+                e.Graphics.FillRectangle(BG, e.Bounds)
+                e.Graphics.DrawString(e.Header.Text, e.Font, FG, e.Bounds, sf)
+            End Using
 
 
         End Using

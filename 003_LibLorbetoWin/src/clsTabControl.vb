@@ -20,13 +20,15 @@ Public Class clsTabControl : Inherits TabControl
 
         ' This is raised only when DrawMode is OwnerDrawFixed.
         Dim Page As TabPage = TabPages(e.Index)
-        e.Graphics.FillRectangle(New SolidBrush(Page.BackColor), e.Bounds)
+        Using BG As New SolidBrush(Page.BackColor)
+            e.Graphics.FillRectangle(BG, e.Bounds)
+        End Using
 
         ' Offset Selected item
         Dim PaddedBounds As Rectangle = e.Bounds
-        ' Selected tab text moves up 2 px and the others move down 1 px. The state must equal
-        ' Selected exactly, so Selected combined with another flag gets the down offset.
-        Dim yOffset As Integer = If(e.State = DrawItemState.Selected, -2, 1)
+        ' Selected tab text moves up 2 px and the others move down 1 px, whatever other flags,
+        ' such as Focus, the state carries.
+        Dim yOffset As Integer = If((e.State And DrawItemState.Selected) = DrawItemState.Selected, -2, 1)
         PaddedBounds.Offset(1, yOffset)
 
         ' Font and Forecolor
