@@ -115,8 +115,11 @@ Public Class LibSonarTests
     Public Sub LoadingReplacesWhatWasThere()
         Dim P As New clsProject
         P.AddWork(NewWork("Old"))
+        Dim Work As String = P.WorkByIndex(1).DataAsXML
+        Dim Twice As String = P.DataAsXML.Replace(Work, Work & Work)
         Assert.True(P.CreateFromXML(New clsProject().DataAsXML))
         Assert.Equal(0, P.WorkCount)
+        Assert.False(P.CreateFromXML(Twice), "a work ID given twice fails the load")
     End Sub
 
     <Fact>
@@ -137,6 +140,13 @@ Public Class LibSonarTests
         Assert.True(W.EverSold And W.EverPublished)
         Assert.Equal(0, P.SubbedCount(12345))
         Assert.Equal(0, P.LatestSubForWork(12345).IDCode)
+
+        Dim Sold As clsSub = P.SubByIndex(1)
+        Sold.Sale = False
+        P.UpdateSub(Sold)
+        P.DeleteSubsBelongingToMarket(3)
+        Assert.False(W.EverSold Or W.EverPublished)
+        Assert.True(Other.EverSold And Other.EverPublished)
     End Sub
 
     <Fact>

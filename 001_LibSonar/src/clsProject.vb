@@ -232,6 +232,8 @@ Public Class clsProject
 				cSubm.RemoveSubByIndex(i)
 			End If
 		Next 
+		
+		Call MarkWorksSoldPublished()
 	End Sub
 	
 	Public Sub Clear()
@@ -305,13 +307,18 @@ Public Class clsProject
 	End Function
 	
 	''' <summary>
-	''' For each submission marked sold or published whose work is found, turns on the matching flag
-	''' of that work.
+	''' Turns every work's flags off, then for each submission marked sold or published whose work is
+	''' found, turns on the matching flag of that work.
 	''' </summary>
 	Private Sub MarkWorksSoldPublished()
 		Dim cSub As clsSub
 		Dim cWork As clsWork
 		Dim lWorkID As Integer
+		
+		For Each cWork In cWorks
+			cWork.EverSold = False
+			cWork.EverPublished = False
+		Next cWork
 		
 		For Each cSub In cSubm
 			If (cSub.Sale Or cSub.Published) Then
