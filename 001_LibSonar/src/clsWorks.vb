@@ -91,6 +91,7 @@ Public Class clsWorks
             Next i
             ArrStr = Nothing
         Catch ex As Exception
+            bRet = False
             cLog.AddAction(ex, MethodBase.GetCurrentMethod)
         End Try
 
