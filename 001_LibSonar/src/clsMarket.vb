@@ -143,13 +143,14 @@ Public Class clsMarket
 		mvarAddress(1) = ""
 		mvarAddress(2) = ""
 		mvarAddress(3) = ""
+		mvarAddress(4) = ""
 		
 		mvarComments = ""
 		mvarEditor = ""
 		mvarEmail = ""
 		mvarFax = ""
 		mvarGuidelines = ""
-		mvarPhone = "'"
+		mvarPhone = ""
 		mvarTitle = ""
 		mvarURL = ""
 		
