@@ -67,10 +67,18 @@ Public Class LCDTesterTests
                 ClickOn(L)
                 Assert.Equal(Expected, L.BackColor)
             Next
+            ClickOn(L)
             Raise(L, "OnKeyUp", New KeyEventArgs(Keys.Right))
             Assert.Equal(Screen.AllScreens.Last.Bounds.Location, L.Location)
             Raise(L, "OnKeyUp", New KeyEventArgs(Keys.Escape))
             Assert.False(L.Visible)
+            Assert.True(F.cmdBegin.Enabled)
+            F.cmdBegin.PerformClick()
+            Assert.Equal(Color.White, L.BackColor)
+            ClickOn(L)
+            ' Close is what the system close command does (CloseReason UserClosing).
+            L.Close()
+            Assert.False(L.Visible Or L.IsDisposed)
             Assert.True(F.cmdBegin.Enabled)
 
             Assert.Equal({cLog.CurrentLogFilename}, Opened(Sub() F.ViewLogFileToolStripMenuItem.PerformClick()))

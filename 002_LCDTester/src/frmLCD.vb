@@ -49,6 +49,14 @@ Public Class frmLCD
         ResumeLayout()
     End Sub
 
+    Private Sub frmLCD_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' The system close command does what Escape does, so the form is kept for the next Begin.
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            frmLCD_KeyUp(Me, New KeyEventArgs(Keys.Escape))
+        End If
+    End Sub
+
     Private Sub frmLCD_KeyUp(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         ' If no screen matches, the index stays 0.
         Dim CurrentScreen As Screen = Screen.FromControl(Me)
@@ -61,6 +69,9 @@ Public Class frmLCD
         Next
         If e.KeyCode = Keys.Escape Then
             Hide()
+            ' The next Begin starts again on white.
+            CurrentColour = eColor.White
+            DisplayColour()
             ' Lets the hide finish before ClosedForm handlers run.
             LibLorbetoWin.cDelay.DoEvents()
             RaiseEvent ClosedForm()
