@@ -114,6 +114,24 @@ Public Class YNotesTests
     End Sub
 
     <Fact>
+    Public Sub UsersCloseHidesTheNoteAndASessionEndLetsItClose()
+        Using R As New NotesRun(Item(3, "One"))
+            Dim N As frmNote = R.Note("One")
+            N.txtMain.Text = "kept"
+            N.Close()
+            Assert.False(N.Visible Or N.IsDisposed)
+            Assert.Contains("<DESCTEXT>kept</DESCTEXT>", R.Saved)
+            ' Mono passes no session end on to a window, so the note gets the closing event with
+            ' the reason Windows gives at log off or shut down.
+            Dim e As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+            N.txtMain.Text = "last"
+            Raise(N, "OnFormClosing", e)
+            Assert.False(e.Cancel, "the note blocks the session end")
+            Assert.Contains("<DESCTEXT>last</DESCTEXT>", R.Saved)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TitleChangesOnlyWhenANewOneIsGiven()
         Using R As New NotesRun(Item(3, "One"))
             Dim N As frmNote = R.Note("One")
@@ -180,6 +198,9 @@ Public Class YNotesTests
             L.Focused = True
             Raise(R.Main.ListView1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
             Assert.True(R.Note("One").Visible)
+            R.Main.ShowToolStripMenuItem.PerformClick()
+            R.Main.ShowToolStripMenuItem.PerformClick()
+            Assert.True(R.Note("One").Visible, "a note opened from the list is shown again by Show all")
         End Using
     End Sub
 
@@ -190,11 +211,13 @@ Public Class YNotesTests
             Assert.True(R.Notes.All(Function(N) Not N.Visible))
             Raise(R.Main.NotifyIcon1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
             Assert.True(R.Notes.All(Function(N) N.Visible))
-            ' A note closed and shown again still saves.
+            ' A closed note stays hidden through Show all and still saves.
             Dim One As frmNote = R.Note("One")
             One.Button1.PerformClick()
             R.Main.ShowToolStripMenuItem.PerformClick()
             R.Main.ShowToolStripMenuItem.PerformClick()
+            Assert.False(One.Visible)
+            Assert.True(R.Note("Two").Visible)
             One.txtMain.Text = "again"
             One.SaveToolStripMenuItem.PerformClick()
             Assert.Contains("<DESCTEXT>again</DESCTEXT>", R.Saved)

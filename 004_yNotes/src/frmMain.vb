@@ -170,7 +170,11 @@ Public Class frmMain
             End
 
         Catch ex As Exception
-
+            ' The program still quits, so a failed save leaves no running program behind.
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            cLog.WriteActionsToLog()
+            NotifyIcon1.Visible = False
+            End
         End Try
 
     End Sub
@@ -419,8 +423,8 @@ L0:
 
     Private Sub ShowAllNotes()
         For i As Integer = My.Application.OpenForms.Count - 1 To 0 Step -1
-            ' The main window is skipped, so "Show all" only affects the note windows.
-            If My.Application.OpenForms(i) IsNot Me Then
+            ' Only note windows are shown, and not those the user closed.
+            If TypeOf My.Application.OpenForms(i) Is frmNote AndAlso Not DirectCast(My.Application.OpenForms(i), frmNote).ClosedByUser Then
                 My.Application.OpenForms(i).Show()
                 My.Application.OpenForms(i).BringToFront()
                 ' Toggling TopMost raises the note above other applications' windows without
@@ -463,6 +467,7 @@ L0:
                         ' DirectCast throws for any form that is not a frmNote. The empty Catch
                         ' skips those.
                         If DirectCast(tmpForm, frmNote).ID = iID Then
+                            DirectCast(tmpForm, frmNote).ClosedByUser = False
                             tmpForm.Show()
                             tmpForm.BringToFront()
                             tmpForm.TopMost = True

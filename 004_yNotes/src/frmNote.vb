@@ -91,12 +91,17 @@ Public Class frmNote
 
     Private Sub frmNote_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason <> CloseReason.ApplicationExitCall Then
-            'Don't really close notes - just hide them unless application is exiting. We'll close them properly when the program closes.
+            'Don't really close notes on the user's close - just hide them. We'll close them properly when the program closes; a log off, shut down or task manager close goes through once the note is saved.
             SaveAndHide()
-            e.Cancel = True
+            e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Set when the note is closed, so Show all leaves it hidden until it is opened from the list.
+    ''' </summary>
+    Public ClosedByUser As Boolean
 
     Public Sub SaveAndHide()
         FormToNote()
@@ -104,6 +109,7 @@ Public Class frmNote
         ' into the note again.
         SuppressChange += 1
         RaiseEvent CloseNote(cNote, Me)
+        ClosedByUser = True
         Me.Hide()
         SuppressChange = 0
     End Sub
