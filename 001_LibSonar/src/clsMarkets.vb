@@ -1,5 +1,4 @@
 Imports LibLorbeto
-Imports LibLorbeto.Compat
 Imports LibLorbeto.Globals
 Imports LibLorbeto.XMLClasses
 
@@ -99,11 +98,11 @@ Public Class clsMarkets
 			
 			Clear()
 			
-			Items = CompatStd.Split("dummy", ",")
+			Items = Split("dummy", ",")
 			cHtml.ExtractXMLArray(XMLData, "<MARKETS>", "</MARKETS>", "</MARKET>", Items)
 			
 			For lCount = 0 To Items.Length - 1
-				If CompatStd.Instr(1, Items(lCount), "<MARKET>", CompatStd.CompareMethod.Text) > 0 Then
+				If InStr(1, Items(lCount), "<MARKET>", CompareMethod.Text) > 0 Then
 					Dim M As New clsMarket
 					
 					M.CreateFromXML((Items(lCount)))

@@ -1,5 +1,4 @@
 Imports LibLorbeto
-Imports LibLorbeto.Compat
 Imports LibLorbeto.Globals
 Imports LibLorbeto.XMLClasses
 
@@ -93,11 +92,11 @@ Public Class clsSubs
 			
 			Clear()
 			
-			XMLItems = CompatStd.Split("dummy", ",")
+			XMLItems = Split("dummy", ",")
 			cHtml.ExtractXMLArray(XMLData, "<SUBMISSIONS>", "</SUBMISSIONS>", "</SUBMISSION>", XMLItems)
 			
 			For lCount = 0 To XMLItems.Length - 1
-				If CompatStd.Instr(1, XMLItems(lCount), "<SUBMISSION>", CompatStd.CompareMethod.Text) > 0 Then
+				If InStr(1, XMLItems(lCount), "<SUBMISSION>", CompareMethod.Text) > 0 Then
 					cSub = New clsSub
 					
 					cSub.CreateFromXML((XMLItems(lCount)))

@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports LibLorbeto.Globals
 Imports LibLorbeto
-Imports LibLorbeto.Compat.CompatStd
 Public Class clsWorks
     Implements System.Collections.IEnumerable
 
