@@ -105,7 +105,7 @@ Public Class clsMarkets
 				If InStr(1, Items(lCount), "<MARKET>", CompareMethod.Text) > 0 Then
 					Dim M As New clsMarket
 					
-					M.CreateFromXML((Items(lCount)))
+					M.CreateFromXML(Items(lCount))
 					Call AddMarket(M)
 				End If
 			Next 
@@ -162,10 +162,8 @@ Public Class clsMarkets
 	
 	Private Function BlankMarket() As clsMarket
 		
-		Dim c As New clsMarket
-		c.Title = "Unknown"
-		BlankMarket = c
-		Return BlankMarket
+		BlankMarket = New clsMarket
+		BlankMarket.Title = "Unknown"
 		
 	End Function
 	

@@ -99,7 +99,7 @@ Public Class clsSubs
 				If InStr(1, XMLItems(lCount), "<SUBMISSION>", CompareMethod.Text) > 0 Then
 					cSub = New clsSub
 					
-					cSub.CreateFromXML((XMLItems(lCount)))
+					cSub.CreateFromXML(XMLItems(lCount))
 					AddSub(cSub)
 				End If
 			Next 
