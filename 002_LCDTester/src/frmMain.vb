@@ -60,7 +60,7 @@ Public Class frmMain
 
 
     Private Sub TimerUpdate_Tick(eventSender As System.Object, eventArgs As System.EventArgs) Handles TimerUpdate.Tick
-        On Error GoTo L0
+        On Error GoTo ErrorHandler
         ' The timer is switched off first, so the update check runs once, 5 seconds after startup.
         TimerUpdate.Enabled = False
 
@@ -72,7 +72,7 @@ Public Class frmMain
         End If
 
         Exit Sub
-L0:
+ErrorHandler:
         cLog.AddAction(Err.Description, System.Reflection.MethodInfo.GetCurrentMethod)
         Resume Next
     End Sub
