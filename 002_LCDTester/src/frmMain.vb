@@ -80,15 +80,13 @@ ErrorHandler:
     Private Sub CheckForUpdate(SuppressForm As Boolean, Beta As Boolean)
         Dim VersionLink As String = cWWW.GenVersionLink(ProgName, Beta)
         Dim DetailsLink As String = cWWW.GenDetailsLink(ProgName, Beta)
-        ' This local Updater hides the form's Updater field, so the call below must use
-        ' Me.Updater.
-        Dim Updater As String
+        Dim UpdaterFile As String
         If Beta Then
-            Updater = "LCDTesterBetaUpd.exe"
+            UpdaterFile = "LCDTesterBetaUpd.exe"
         Else
-            Updater = "LCDTesterUpd.exe"
+            UpdaterFile = "LCDTesterUpd.exe"
         End If
-        Me.Updater.CheckForUpdate(SuppressForm, VersionLink, DetailsLink, Updater, DATAPATH, My.Application.Info.Version.ToString, My.Application.Info.ProductName)
+        Updater.CheckForUpdate(SuppressForm, VersionLink, DetailsLink, UpdaterFile, DATAPATH, My.Application.Info.Version.ToString, My.Application.Info.ProductName)
     End Sub
 
     Private Sub Updater_NewVersionAvailable(VersionString As String) Handles Updater.NewVersionAvailable
