@@ -182,7 +182,7 @@ Public Class frmMain
     Private Sub TimerUpdate_Tick(eventSender As Object, eventArgs As EventArgs) Handles TimerUpdate.Tick
 
         ' Any error is logged and execution resumes at the next statement.
-        On Error GoTo L0
+        On Error GoTo ErrorHandler
 
         ' Disabled on the first tick, so the automatic check happens once per run.
         TimerUpdate.Enabled = False
@@ -199,7 +199,7 @@ Public Class frmMain
         End If
 
         Return
-L0:
+ErrorHandler:
         cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod())
         Resume Next
 
