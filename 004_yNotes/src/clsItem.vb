@@ -81,7 +81,7 @@ Public Class clsItem
             Top = LibLorbetoWin.Globals.modGlobals.cXML.ExtractInt(XMLData, "TOP")
             Height = LibLorbetoWin.Globals.modGlobals.cXML.ExtractInt(XMLData, "HEIGHT")
             ' Loaded heights below 70 are raised to 70, so a stored 40 comes back as 70.
-            If Height < 70 Then Height = 70
+            If Height < MinimisedSize Then Height = MinimisedSize
             Width = LibLorbetoWin.Globals.modGlobals.cXML.ExtractInt(XMLData, "WIDTH")
             ' The stored integer is taken directly as the window state.
             WinState = LibLorbetoWin.Globals.modGlobals.cXML.ExtractInt(XMLData, "WS")

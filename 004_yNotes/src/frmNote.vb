@@ -157,7 +157,7 @@ Public Class frmNote
     Private Sub cmdMin_Click(sender As Object, e As EventArgs) Handles cmdMin.Click
         ' A collapsed note is 43 pixels high (23 for Button1 plus 20), which is under 70, so the
         ' next click expands it again.
-        If Me.Height <= 70 Then
+        If Me.Height <= MinimisedSize Then
             Me.Height = cNote.FullHeight
         Else
             Me.Height = Button1.Height + 20
