@@ -345,8 +345,8 @@ Public Class ListControl
                 ' by GetRequiredWidth.
                 colStart += (WidthPadding / 2)
                 sCol = C.Text
-                Dim URGH As Integer = GetOffset(colnum, G.MeasureString(sCol, MyFont).Width, C.Alignment)
-                G.DrawString(sCol, MyFont, HeaderBrush, colStart + URGH, rowStart)
+                Dim xOffset As Integer = GetOffset(colnum, G.MeasureString(sCol, MyFont).Width, C.Alignment)
+                G.DrawString(sCol, MyFont, HeaderBrush, colStart + xOffset, rowStart)
                 colStart += (Widths(colnum).Width + (WidthPadding / 2))
                 colnum += 1
             Next
