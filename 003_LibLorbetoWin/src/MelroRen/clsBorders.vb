@@ -12,21 +12,13 @@ Namespace LibLorbetoWin.MelroRen
 
         Public ReadOnly Property Height As Integer
             Get
-                Dim intReturn As Integer
-
-                intReturn = Me.Bottom + Me.Top
-
-                Return intReturn
+                Return Me.Bottom + Me.Top
             End Get
         End Property
 
         Public ReadOnly Property Width As Integer
             Get
-                Dim intReturn As Integer
-
-                intReturn = Me.Right + Me.Left
-
-                Return intReturn
+                Return Me.Right + Me.Left
             End Get
         End Property
 
