@@ -72,9 +72,9 @@ Public Class clsPicBox
         End Get
         Set(value As Boolean)
             If value Then
-                Font = New Font(Font, CType(Font.Style Or FontStyle.Bold, FontStyle))
+                Font = New Font(Font, Font.Style Or FontStyle.Bold)
             Else
-                Font = New Font(Font, CType(Font.Style And Not FontStyle.Bold, FontStyle))
+                Font = New Font(Font, Font.Style And Not FontStyle.Bold)
             End If
         End Set
     End Property
@@ -110,9 +110,9 @@ Public Class clsPicBox
         End Get
         Set(value As Boolean)
             If value Then
-                Font = New Font(Font, CType(Font.Style Or FontStyle.Italic, FontStyle))
+                Font = New Font(Font, Font.Style Or FontStyle.Italic)
             Else
-                Font = New Font(Font, CType(Font.Style And Not FontStyle.Italic, FontStyle))
+                Font = New Font(Font, Font.Style And Not FontStyle.Italic)
             End If
         End Set
     End Property
@@ -127,9 +127,9 @@ Public Class clsPicBox
         End Get
         Set(value As Boolean)
             If value Then
-                Font = New Font(Font, CType(Font.Style Or FontStyle.Underline, FontStyle))
+                Font = New Font(Font, Font.Style Or FontStyle.Underline)
             Else
-                Font = New Font(Font, CType(Font.Style And Not FontStyle.Underline, FontStyle))
+                Font = New Font(Font, Font.Style And Not FontStyle.Underline)
             End If
         End Set
     End Property
