@@ -56,7 +56,7 @@ Public Class clsReportAsHtml
         If Not mvarTableWidth.Contains("%") Then
             ' Pixel widths are capped to the screen's working area less 10. Example: on a 1280 px
             ' area the cap is 1270.
-            If CInt(mvarTableWidth) > My.Computer.Screen.WorkingArea.Width - 10 Then mvarTableWidth = CInt(My.Computer.Screen.WorkingArea.Width - 10)
+            If CInt(mvarTableWidth) > My.Computer.Screen.WorkingArea.Width - 10 Then mvarTableWidth = My.Computer.Screen.WorkingArea.Width - 10
         End If
         mvarTableBorder = 0
         mvarTableOpenCount = 0
