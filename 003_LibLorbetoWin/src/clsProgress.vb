@@ -128,19 +128,19 @@ Public Class clsProgress
     End Sub
 
     ''' <summary>
-    ''' Non-forced calls are dropped while Timer is still before i, so the bar redraws at most once
-    ''' every 0.15 seconds. Forced calls always draw and restart that window. i is kept per
-    ''' instance, so all picture boxes drawn by one clsProgress share the window.
+    ''' Non-forced calls are dropped while Timer is still before NextShowTime, so the bar redraws at
+    ''' most once every 0.15 seconds. Forced calls always draw and restart that window. NextShowTime
+    ''' is kept per instance, so all picture boxes drawn by one clsProgress share the window.
     ''' </summary>
     Private Sub ShowProgress(ByVal Pic1 As PictureBox, ByVal CurrentValue As Double, ByVal Maxvalue As Double, ByVal TextString As String, ByVal ShowPercent As Boolean, ByVal ForceShow As Boolean, ByVal TextColour As Color, ByVal BarColour As Color, ByVal BGColor As Color)
-        Static i As Single
+        Static NextShowTime As Single
         If Not ForceShow Then
             ' After midnight Timer starts again from 0, below a window set before it.
-            If DateAndTime.Timer < i And i - DateAndTime.Timer <= 0.15 Then Exit Sub
+            If DateAndTime.Timer < NextShowTime And NextShowTime - DateAndTime.Timer <= 0.15 Then Exit Sub
         End If
 
         Try
-            i = DateAndTime.Timer + 0.15
+            NextShowTime = DateAndTime.Timer + 0.15
             ' When Maxvalue is zero, CurrentValue is taken as the fraction itself.
             If Maxvalue = 0 Then Maxvalue = 1
             Dim Value As Double = CurrentValue / Maxvalue
