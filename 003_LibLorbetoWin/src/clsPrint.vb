@@ -30,7 +30,7 @@ Public Class clsPrint
     ''' Number of characters already printed. It carries over between PrintPage calls and returns to
     ''' 0 after the last page, so the next job starts at the beginning.
     ''' </summary>
-    Dim h As Integer
+    Dim CharsPrinted As Integer
 
     Private Sub PD1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PD1.PrintPage
 
@@ -61,19 +61,19 @@ Public Class clsPrint
             Dim sf As New StringFormat(StringFormatFlags.LineLimit)
             Dim nFit, nLines As Int32
 
-            ' Mid is 1-based, so h + 1 is the first unprinted character. For example, h = 1200
-            ' starts at the 1201st.
-            e.Graphics.MeasureString(Mid(sText, h + 1), fFont, New SizeF(nDocWidth, nDocHeight), sf, nFit, nLines)
+            ' Mid is 1-based, so CharsPrinted + 1 is the first unprinted character. For example,
+            ' CharsPrinted = 1200 starts at the 1201st.
+            e.Graphics.MeasureString(Mid(sText, CharsPrinted + 1), fFont, New SizeF(nDocWidth, nDocHeight), sf, nFit, nLines)
 
-            e.Graphics.DrawString(Mid(sText, h + 1), fFont, Brushes.Black, rcArea, sf)
-            h = h + nFit
+            e.Graphics.DrawString(Mid(sText, CharsPrinted + 1), fFont, Brushes.Black, rcArea, sf)
+            CharsPrinted = CharsPrinted + nFit
 
             ' Empty text gives nFit = 0 and prints one blank page.
-            If h < sText.Length Then
+            If CharsPrinted < sText.Length Then
                 e.HasMorePages = True
             Else
                 e.HasMorePages = False
-                h = 0
+                CharsPrinted = 0
             End If
         End With
     End Sub
