@@ -99,7 +99,7 @@ Public Class frmDownload
             lblFileOnly.Text = "Connecting to " & cSite.Address
             Application.DoEvents()
 
-            cFTP.OpenConnection(cSite.Address, CInt(cSite.Port), cSite.Login, cSite.Password, blnSslChecked)
+            cFTP.OpenConnection(cSite.Address, cSite.Port, cSite.Login, cSite.Password, blnSslChecked)
 
         Catch ex As Exception
 
@@ -118,7 +118,7 @@ Public Class frmDownload
 
                 Try
 
-                    cFTP.OpenConnection(cSite.Address, CInt(cSite.Port), cSite.Login, cSite.Password, blnSslChecked)
+                    cFTP.OpenConnection(cSite.Address, cSite.Port, cSite.Login, cSite.Password, blnSslChecked)
 
                 Catch ex2 As Exception
 

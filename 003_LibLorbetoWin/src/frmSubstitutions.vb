@@ -176,7 +176,7 @@ Public Class frmSubstitutions
 
         ' The focused row, not the selection, picks what is edited. It is Nothing when no row has
         ' focus.
-        Selected = CType(Me.ListSubs.FocusedItem, ListViewItem)
+        Selected = Me.ListSubs.FocusedItem
         If Selected Is Nothing Then Return
 
         Dim frmedit As New frmSubstitute
