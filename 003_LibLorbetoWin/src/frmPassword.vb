@@ -42,9 +42,7 @@ Public Class frmPassword
 
     Public ReadOnly Property Password As String
         Get
-            Dim P As String = ""
-            P = Me.txtPW.Text
-            Return P
+            Return Me.txtPW.Text
         End Get
     End Property
 

@@ -52,9 +52,7 @@ Partial Public Class frmSplash
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         Try
-            Dim sp As System.Drawing.Image
-            sp = My.Resources.DefaultSplash
-            Picture1.BackgroundImage = sp
+            Picture1.BackgroundImage = My.Resources.DefaultSplash
         Catch ex As Exception
         End Try
         SetupForm(AppTitle, About, CompanyName)
@@ -64,9 +62,7 @@ Partial Public Class frmSplash
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         Try
-            Dim sp As System.Drawing.Image
-            sp = My.Resources.DefaultSplash
-            Picture1.BackgroundImage = sp
+            Picture1.BackgroundImage = My.Resources.DefaultSplash
         Catch ex As Exception
         End Try
         ' Same default company as mvarCompanyname.
