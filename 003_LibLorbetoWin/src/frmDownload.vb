@@ -32,8 +32,6 @@ Public Class frmDownload
 
         Dim resultPrefix As String
 
-        Dim intNamedFileCount As Integer
-
         Dim cFTP As clsFTPFluent
         Dim cSite As FTPUpload.clsSite
         Dim strNowUploading As String
@@ -55,7 +53,6 @@ Public Class frmDownload
         lblSiteAndPath.Text = "Source: " & SourceFolder
         ' The FTP calls run on the UI thread, so this lets the labels repaint before they block.
         Application.DoEvents()
-        intNamedFileCount = FileNames.Count
 
         cSite = FTPUpload.modGlobals.cSites.SiteByName(SiteName)
 

@@ -58,8 +58,6 @@ Friend Class frmUpload
             ' blocking connect.
             System.Windows.Forms.Application.DoEvents()
 
-            Dim intFiles As Integer = FilesWithPaths.Count()
-
             Dim cNewSite As clsSite
             cNewSite = cSites.SiteByName(SiteName)
 
