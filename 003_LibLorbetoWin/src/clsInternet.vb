@@ -82,7 +82,7 @@ Public Class clsInternet
 
         ' Types 0 and 1 leave WebRequest.DefaultWebProxy as it is. Any other type with a server
         ' name replaces it for every later request in the process.
-        ProxyType = CInt(cSettings.sGet("ProxyType", 0))
+        ProxyType = CInt(cSettings.sGet("ProxyType", icDefault))
         ProxyServer = CStr(cSettings.sGet("ProxyServer", ""))
         ProxyPort = CStr(cSettings.sGet("ProxyPort", ""))
 
