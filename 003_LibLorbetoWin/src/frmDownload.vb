@@ -15,12 +15,12 @@ Public Class frmDownload
     ''' <summary>
     ''' Raised on every close, whether a download is running or not.
     ''' </summary>
-    Private Sub frmUpload_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmDownload_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         RaiseEvent ClosedForm()
 
     End Sub
 
-    Private Sub frmUpload_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDownload_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         StandardFormSetup(Me)
         Me.ClearForm()
     End Sub
@@ -34,7 +34,7 @@ Public Class frmDownload
 
         Dim cFTP As clsFTPFluent
         Dim cSite As FTPUpload.clsSite
-        Dim strNowUploading As String
+        Dim strNowDownloading As String
         Dim x As Integer
         Dim blnDownLoadDirectory As Boolean
 
@@ -191,20 +191,20 @@ Public Class frmDownload
                 Catch ex As Exception
                 End Try
 
-                strNowUploading = IO.Path.Combine(DestFolder, FileNames.Item(lngFileCt))
+                strNowDownloading = IO.Path.Combine(DestFolder, FileNames.Item(lngFileCt))
 
                 lblFileXofY.Text = "File " & lngFileCt & " of " & FileNames.Count & resultPrefix
 
-                lblMbDone.Text = "0 of " & System.Math.Round(cFile.Filesize(strNowUploading) / 1024, 0) & "kb"
+                lblMbDone.Text = "0 of " & System.Math.Round(cFile.Filesize(strNowDownloading) / 1024, 0) & "kb"
                 RaiseEvent FTPProgress("Downloading " & Me.lblFileXofY.Text & " - " & Me.lblMbDone.Text)
 
                 Application.DoEvents()
 
-                cLog.AddAction("Downloading " & strNowUploading & " from " & cSite.Address)
+                cLog.AddAction("Downloading " & strNowDownloading & " from " & cSite.Address)
 
                 Try
 
-                    cFTP.DownloadFile(cFile.FileOnly(strNowUploading), strNowUploading)
+                    cFTP.DownloadFile(cFile.FileOnly(strNowDownloading), strNowDownloading)
 
                 Catch ex As Exception
 
@@ -223,7 +223,7 @@ Public Class frmDownload
 
                     If Not Silent Then
 
-                        If MsgBox("Download failed: " & cFile.FileOnly(strNowUploading) & " (" & ex.Message & ")", MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then
+                        If MsgBox("Download failed: " & cFile.FileOnly(strNowDownloading) & " (" & ex.Message & ")", MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then
 
                             ClearForm()
 
