@@ -207,8 +207,8 @@ Friend Class frmUpload
 
             If strThisFilename.Contains("?") Or strThisFilename.Contains("*") Then
                 strExpanded = System.IO.Directory.GetFiles(cFile.PathOnly(strThisFilename), IO.Path.GetFileName(strThisFilename), IO.SearchOption.TopDirectoryOnly)
-                For Each strEncoded As String In strExpanded
-                    ExpandAllWildcards.Add(My.Computer.FileSystem.GetFileInfo(strEncoded))
+                For Each strFound As String In strExpanded
+                    ExpandAllWildcards.Add(My.Computer.FileSystem.GetFileInfo(strFound))
                 Next
 
             Else
