@@ -126,19 +126,19 @@ Public Class clsFormFont
 
     Sub TickCurrentFont(mnuParent As ToolStripMenuItem)
         Dim MenuItems As Object
-        ' FoundFont stays True only when no item matches FormFont. In that case the last item,
+        ' NoFontFound stays True only when no item matches FormFont. In that case the last item,
         ' Windows Default, is ticked.
-        Dim FoundFont As Boolean = True
+        Dim NoFontFound As Boolean = True
         Try
             For i = 0 To mnuParent.DropDownItems.Count - 1
                 MenuItems = mnuParent.DropDownItems.Item(i)
                 DirectCast(MenuItems, ToolStripMenuItem).Checked = False
                 If FormFont IsNot Nothing AndAlso CType(MenuItems, ToolStripMenuItem).Text.ToLower = FormFont.Name.ToLower Then
                     CType(MenuItems, ToolStripMenuItem).Checked = True
-                    FoundFont = False
+                    NoFontFound = False
                 End If
             Next
-            If FoundFont Then
+            If NoFontFound Then
                 ' On an empty menu this throws, and the error is logged.
                 MenuItems = mnuParent.DropDownItems.Item(mnuParent.DropDownItems.Count - 1)
                 DirectCast(MenuItems, ToolStripMenuItem).Checked = True
