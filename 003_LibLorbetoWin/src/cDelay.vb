@@ -6,7 +6,7 @@ Namespace LibLorbetoWin
 Public Module cDelay
     ' Simple delay module with stub for future DoEvents removal
 
-    Private c As Single
+    Private NextDoEvents As Single
 
     Public Sub DoEventsForced()
         ' Simply call DoEvents 
@@ -55,10 +55,10 @@ Public Module cDelay
         ' To be called within loops to improve responsiveness, with low impact
         ' vs calling DoEvents on every loop
         ' After midnight Timer starts again from 0, below a threshold set before it.
-        If DateAndTime.Timer > c Or c - DateAndTime.Timer > 0.3 Then
+        If DateAndTime.Timer > NextDoEvents Or NextDoEvents - DateAndTime.Timer > 0.3 Then
             Application.DoEvents()
             ' Pumps at most once every 0.3 seconds of Timer.
-            c = DateAndTime.Timer + 0.3
+            NextDoEvents = DateAndTime.Timer + 0.3
         End If
     End Sub
 
