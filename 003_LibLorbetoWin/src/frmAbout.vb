@@ -47,7 +47,7 @@ Public Class frmAbout
 		cWWW.VisitLorbetoCom("pad/")
 	End Sub
 
-	Private Sub Label9_Click(sender As Object, e As EventArgs) Handles LabelPaypalLink.Click
+	Private Sub LabelPaypalLink_Click(sender As Object, e As EventArgs) Handles LabelPaypalLink.Click
 		cWWW.WebSiteVisit(strDonateLink)
 	End Sub
 	Private Sub Label10_Click(sender As Object, e As EventArgs) Handles Label10.Click

@@ -171,7 +171,7 @@ Public Class frmSubstitutions
         ListSubs.Items(j + Offset - 1).Selected = True
     End Sub
 
-    Private Sub ListView1_DoubleClick(sender As Object, e As EventArgs) Handles ListSubs.DoubleClick
+    Private Sub ListSubs_DoubleClick(sender As Object, e As EventArgs) Handles ListSubs.DoubleClick
         Dim Selected As ListViewItem
 
         ' The focused row, not the selection, picks what is edited. It is Nothing when no row has
