@@ -1,4 +1,3 @@
-Imports LibLorbetoControls.CustomControls
 Imports LibLorbetoWin.Globals
 
 Namespace LibLorbetoWin
