@@ -171,12 +171,12 @@ Public Class frmSubstitutions
         ListSubs.Items(j + Offset - 1).Selected = True
     End Sub
 
-    Private Sub ListView1_DoubleClick(sender As Object, e As EventArgs) Handles ListSubs.DoubleClick
+    Private Sub ListSubs_DoubleClick(sender As Object, e As EventArgs) Handles ListSubs.DoubleClick
         Dim Selected As ListViewItem
 
         ' The focused row, not the selection, picks what is edited. It is Nothing when no row has
         ' focus.
-        Selected = CType(Me.ListSubs.FocusedItem, ListViewItem)
+        Selected = Me.ListSubs.FocusedItem
         If Selected Is Nothing Then Return
 
         Dim frmedit As New frmSubstitute

@@ -58,8 +58,6 @@ Friend Class frmUpload
             ' blocking connect.
             System.Windows.Forms.Application.DoEvents()
 
-            Dim intFiles As Integer = FilesWithPaths.Count()
-
             Dim cNewSite As clsSite
             cNewSite = cSites.SiteByName(SiteName)
 
@@ -209,8 +207,8 @@ Friend Class frmUpload
 
             If strThisFilename.Contains("?") Or strThisFilename.Contains("*") Then
                 strExpanded = System.IO.Directory.GetFiles(cFile.PathOnly(strThisFilename), IO.Path.GetFileName(strThisFilename), IO.SearchOption.TopDirectoryOnly)
-                For Each strEncoded As String In strExpanded
-                    ExpandAllWildcards.Add(My.Computer.FileSystem.GetFileInfo(strEncoded))
+                For Each strFound As String In strExpanded
+                    ExpandAllWildcards.Add(My.Computer.FileSystem.GetFileInfo(strFound))
                 Next
 
             Else
